@@ -31,6 +31,7 @@ Partial Public Class frmH0501YS
 
     Private mintPrintTenpo As Integer       'プリンタを制御する処理店舗CD
     Private mblnFlgMrsNG As Boolean         '明細のチェック結果
+    Private mobjDENP_Get As New FrmDENP_Get.mFrmDENP_Get   '伝票検索画面
 
 #End Region
 
