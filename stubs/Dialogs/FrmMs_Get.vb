@@ -103,7 +103,7 @@ Namespace FrmMs_Get
                                                     , "FROM1", fncToLng(txtCond1(0).Text), "TO1", fncToLng(txtCond1(1).Text)), "コード", "名称")
                 End If
             Catch ex As Exception
-                MessageBox.Show(ex.Message, "マスタ検索", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(ex.ToString, "マスタ検索", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End Sub
 #End Region
