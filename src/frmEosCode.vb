@@ -36,10 +36,13 @@ Public Class frmEosCode
             .SelectionMode = DataGridViewSelectionMode.FullRowSelect
             .MultiSelect = False
         End With
+        pnlBtn.Width = Me.ClientSize.Width
         btnOK.Text = "OK"
         btnOK.SetBounds(Me.ClientSize.Width - 200, 8, 90, 28)
+        btnOK.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         btnCancel.Text = "キャンセル"
         btnCancel.SetBounds(Me.ClientSize.Width - 100, 8, 90, 28)
+        btnCancel.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         btnCancel.DialogResult = DialogResult.Cancel
         pnlBtn.Controls.AddRange(New Control() {btnOK, btnCancel})
         Me.Controls.Add(dgvList)

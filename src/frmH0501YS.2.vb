@@ -622,6 +622,7 @@ Partial Public Class frmH0501YS
 
                     subXml_画面定義_Read()  '最新の内容を読み込み
                     subXml_to_項目Data()    '画面定義を項目制御マスタへ
+                    lblPrinter.Text = fncCheckPrinter(CStr(mXml画面定義.XmlMyPrinter).Trim)
 
                     sub画面項目セット処理() '項目制御マスタに設定
 
@@ -769,6 +770,7 @@ Partial Public Class frmH0501YS
         mXml画面定義.Xml売上日付 = fncMake1Line(gudt項目Data(10))
         mXml画面定義.Xml伝票番号 = fncMake1Line(gudt項目Data(11))
 
+        mXml画面定義.XmlMyPrinter = gudt項目Data(0).strName
         mXml画面定義.Xmlカーソル移動順 = gintCursorOrderType
 
 

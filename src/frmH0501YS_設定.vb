@@ -54,7 +54,7 @@ Public Class frmH0501YS_設定
         'プリンタ・カーソル移動順
         cbo印刷 = New ComboBox With {.Location = New Point(150, 305), .Size = New Size(380, 22), .DropDownStyle = ComboBoxStyle.DropDownList}
         cboカーソル移動順 = New ComboBox With {.Location = New Point(150, 337), .Size = New Size(380, 22), .DropDownStyle = ComboBoxStyle.DropDownList}
-        cboカーソル移動順.Items.AddRange(New Object() {"0:全項目", "1:売上金額・値引金額を飛ばす"})
+        cboカーソル移動順.Items.AddRange(New Object() {"0:全項目", "1:売上売価・割引率を飛ばす"})
 
         btnYes = New Button With {.Text = "更新(&Y)", .Location = New Point(675, 352), .Size = New Size(110, 36)}
         btnCancel = New Button With {.Text = "キャンセル", .Location = New Point(795, 352), .Size = New Size(110, 36), _

@@ -18,6 +18,9 @@ Public Class rptNorretra
     Private mfntLarge As Font
     Private mfntNormal As Font
     Private mfntSmall As Font
+    Private mfntBold As Font
+    Private mpenLine As Pen
+    Private mpenThin As Pen
 
 #Region "ページ作成"
     Protected Overrides Sub MakePages()
@@ -26,22 +29,31 @@ Public Class rptNorretra
         Dim strKey As String = Nothing
 
         If dtbPrint Is Nothing Then Exit Sub
-        mfntTitle = New Font(FONT_NAME, 20.0!, FontStyle.Bold)
-        mfntLarge = New Font(FONT_NAME, 14.0!, FontStyle.Regular)
-        mfntNormal = New Font(FONT_NAME, 10.0!, FontStyle.Regular)
-        mfntSmall = New Font(FONT_NAME, 8.5!, FontStyle.Regular)
+        mfntTitle = fncFont(20.0!, FontStyle.Bold)
+        mfntLarge = fncFont(14.0!, FontStyle.Regular)
+        mfntNormal = fncFont(10.0!, FontStyle.Regular)
+        mfntSmall = fncFont(8.5!, FontStyle.Regular)
+        mfntBold = fncFont(11.0!, FontStyle.Bold)
+        mpenLine = New Pen(Color.Black, 0.25!)
+        mpenThin = New Pen(Color.Silver, 0.15!)
 
-        ' 伝票＋種類（納品書／控／受領書）ごとにまとめて印字する
-        For Each dtr As DataRow In dtbPrint.Rows
-            Dim strRowKey As String = String.Join("|", dtr("KUBN"), dtr("TENPO"), dtr("KYAKU"), dtr("DDATE"), dtr("DENP"), dtr("DENP_TYPE"))
-            If strKey IsNot Nothing AndAlso strRowKey <> strKey Then
-                sub伝票印字(lstSlip)
-                lstSlip.Clear()
-            End If
-            strKey = strRowKey
-            lstSlip.Add(dtr)
-        Next
-        If lstSlip.Count > 0 Then sub伝票印字(lstSlip)
+        Try
+            ' 伝票＋種類（納品書／控／受領書）ごとにまとめて印字する
+            For Each dtr As DataRow In dtbPrint.Rows
+                Dim strRowKey As String = String.Join("|", dtr("KUBN"), dtr("TENPO"), dtr("KYAKU"), dtr("DDATE"), dtr("DENP"), dtr("DENP_TYPE"))
+                If strKey IsNot Nothing AndAlso strRowKey <> strKey Then
+                    sub伝票印字(lstSlip)
+                    lstSlip.Clear()
+                End If
+                strKey = strRowKey
+                lstSlip.Add(dtr)
+            Next
+            If lstSlip.Count > 0 Then sub伝票印字(lstSlip)
+        Finally
+            For Each obj As IDisposable In New IDisposable() {mfntTitle, mfntLarge, mfntNormal, mfntSmall, mfntBold, mpenLine, mpenThin}
+                obj.Dispose()
+            Next
+        End Try
     End Sub
 
     ''' <summary>
@@ -74,7 +86,7 @@ Public Class rptNorretra
 
         'タイトル
         subText(g, fncStr(dtr, "TITLE"), mfntTitle, 15, 12, 180, StringAlignment.Center)
-        g.DrawLine(Pens.Black, 70, 22, 140, 22)
+        g.DrawLine(mpenLine, 70, 22, 140, 22)
 
         '伝票情報（右上）
         subText(g, "伝票日付 " & fncDate(fncDec(dtr, "DDATE")), mfntNormal, 130, 28, 65, StringAlignment.Far)
@@ -85,7 +97,7 @@ Public Class rptNorretra
         subText(g, "〒" & fncStr(dtr, "KMF_ZIPCD"), mfntNormal, 15, 30, 110, StringAlignment.Near)
         subText(g, fncStr(dtr, "KMF_ADDR"), mfntNormal, 15, 35, 110, StringAlignment.Near)
         subText(g, fncStr(dtr, "KMF_NM") & "  様", mfntLarge, 15, 42, 110, StringAlignment.Near)
-        g.DrawLine(Pens.Black, 15, 49, 120, 49)
+        g.DrawLine(mpenLine, 15, 49, 120, 49)
         subText(g, "TEL " & fncStr(dtr, "KMF_TEL") & "   得意先ｺｰﾄﾞ " & fncDec(dtr, "KYAKU").ToString("0"), mfntSmall, 15, 51, 110, StringAlignment.Near)
         'その他名称（あれば）
         For intI = 1 To 3
@@ -100,7 +112,7 @@ Public Class rptNorretra
         subText(g, "担当 " & fncStr(dtr, "TANTO_NM"), mfntNormal, 130, 52, 65, StringAlignment.Far)
 
         If fncDec(dtr, "DENP_TYPE") = 2 Then
-            subText(g, "上記の通り受領いたしました。", mfntNormal, 15, 62, 110, StringAlignment.Near)
+            subText(g, "下記の通り受領いたしました。", mfntNormal, 15, 62, 110, StringAlignment.Near)
         Else
             subText(g, "下記の通り納品いたしました。", mfntNormal, 15, 62, 110, StringAlignment.Near)
         End If
@@ -109,7 +121,7 @@ Public Class rptNorretra
         sngY = 68
         g.FillRectangle(Brushes.Gainsboro, 15, sngY, 180, LINE_H)
         sub明細行(g, sngY, "No", "商品名", "数量", "単価", "金額", "税率")
-        g.DrawRectangle(Pens.Black, 15, sngY, 180, LINE_H)
+        g.DrawRectangle(mpenLine, 15, sngY, 180, LINE_H)
         Return sngY + LINE_H
     End Function
 #End Region
@@ -135,17 +147,17 @@ Public Class rptNorretra
                      Format(fncDec(dtr, "URKEI_N"), "#,##0"),
                      fncDec(dtr, "TAXRATE").ToString("0.#") & "%")
             sngY += LINE_H
-            g.DrawLine(Pens.LightGray, 15, sngY, 195, sngY)
+            g.DrawLine(mpenThin, 15, sngY, 195, sngY)
         Next
         '空行を含めて枠を描く
         sngY = sngTop + LINE_H * LINE_MAX
-        g.DrawRectangle(Pens.Black, 15, sngTop, 180, sngY - sngTop)
+        g.DrawRectangle(mpenLine, 15, sngTop, 180, sngY - sngTop)
         Return sngY
     End Function
 
     Private Sub sub明細行(ByVal g As Graphics, ByVal sngY As Single, ByVal strNo As String, ByVal strName As String,
                          ByVal strKosu As String, ByVal strTanka As String, ByVal strKingaku As String, ByVal strRate As String)
-        sngY += 1.5!
+        sngY += 1.0!
         subText(g, strNo, mfntNormal, 15, sngY, 10, StringAlignment.Center)
         subText(g, strName, mfntNormal, 27, sngY, 85, StringAlignment.Near)
         subText(g, strKosu, mfntNormal, 112, sngY, 18, StringAlignment.Far)
@@ -174,23 +186,21 @@ Public Class rptNorretra
         If dec内税 <> 0 Then sub合計行(g, sngR, "(内消費税)", dec内税) : sngR += LINE_H
         g.FillRectangle(Brushes.Gainsboro, 125, sngR, 70, LINE_H)
         sub合計行(g, sngR, "合計", fncDec(dtr, "TURIAGE"), True) : sngR += LINE_H
-        g.DrawRectangle(Pens.Black, 125, sngT, 70, sngR - sngT)
+        g.DrawRectangle(mpenLine, 125, sngT, 70, sngR - sngT)
 
         '税率別内訳（左）
         subText(g, "税率別内訳", mfntSmall, 15, sngT, 100, StringAlignment.Near)
         sngT += 5
-        subText(g, "税率     外税対象額   消費税  内税対象額  内消費税", mfntSmall, 15, sngT, 105, StringAlignment.Near)
-        g.DrawLine(Pens.Black, 15, sngT + 4.5!, 117, sngT + 4.5!)
+        sub税率行(g, sngT, "税率", "外税対象額", "消費税", "内税対象額", "内消費税")
+        g.DrawLine(mpenLine, 15, sngT + 4.5!, 110, sngT + 4.5!)
         sngT += 5
         If STaxDt IsNot Nothing Then
             For Each dtrTax As DataRow In STaxDt.Select("KUBN = " & fncDec(dtr, "KUBN").ToString("0") &
                                                        " AND DDATE = " & fncDec(dtr, "DDATE").ToString("0") &
                                                        " AND DENP = " & fncDec(dtr, "DENP").ToString("0"), "TAXRATE DESC")
-                subText(g, fncDec(dtrTax, "TAXRATE").ToString("0") & "%", mfntSmall, 15, sngT, 10, StringAlignment.Far)
-                subText(g, Format(fncDec(dtrTax, "STaxedAmount"), "#,##0"), mfntSmall, 26, sngT, 22, StringAlignment.Far)
-                subText(g, Format(fncDec(dtrTax, "STax"), "#,##0"), mfntSmall, 49, sngT, 18, StringAlignment.Far)
-                subText(g, Format(fncDec(dtrTax, "UTaxedAmount"), "#,##0"), mfntSmall, 68, sngT, 22, StringAlignment.Far)
-                subText(g, Format(fncDec(dtrTax, "UTax"), "#,##0"), mfntSmall, 91, sngT, 18, StringAlignment.Far)
+                sub税率行(g, sngT, fncDec(dtrTax, "TAXRATE").ToString("0") & "%",
+                         Format(fncDec(dtrTax, "STaxedAmount"), "#,##0"), Format(fncDec(dtrTax, "STax"), "#,##0"),
+                         Format(fncDec(dtrTax, "UTaxedAmount"), "#,##0"), Format(fncDec(dtrTax, "UTax"), "#,##0"))
                 sngT += 4.5!
                 If fncDec(dtrTax, "HTaxedAmount") <> 0 Then
                     subText(g, "非課税 " & Format(fncDec(dtrTax, "HTaxedAmount"), "#,##0"), mfntSmall, 26, sngT, 60, StringAlignment.Near)
@@ -208,17 +218,26 @@ Public Class rptNorretra
 
         '受領書は受領印欄
         If fncDec(dtr, "DENP_TYPE") = 2 Then
-            g.DrawRectangle(Pens.Black, 165, sngY, 30, 30)
+            g.DrawRectangle(mpenLine, 165, sngY, 30, 30)
             subText(g, "受領印", mfntSmall, 165, sngY + 1, 30, StringAlignment.Center)
         End If
     End Sub
 
+    Private Sub sub税率行(ByVal g As Graphics, ByVal sngY As Single, ByVal strRate As String, ByVal strSTaxed As String,
+                         ByVal strSTax As String, ByVal strUTaxed As String, ByVal strUTax As String)
+        subText(g, strRate, mfntSmall, 15, sngY, 10, StringAlignment.Far)
+        subText(g, strSTaxed, mfntSmall, 26, sngY, 22, StringAlignment.Far)
+        subText(g, strSTax, mfntSmall, 49, sngY, 18, StringAlignment.Far)
+        subText(g, strUTaxed, mfntSmall, 68, sngY, 22, StringAlignment.Far)
+        subText(g, strUTax, mfntSmall, 91, sngY, 18, StringAlignment.Far)
+    End Sub
+
     Private Sub sub合計行(ByVal g As Graphics, ByVal sngY As Single, ByVal strName As String, ByVal decValue As Decimal,
                          Optional ByVal blnBold As Boolean = False)
-        Dim fnt As Font = If(blnBold, mfntLarge, mfntNormal)
+        Dim fnt As Font = If(blnBold, mfntBold, mfntNormal)
         subText(g, strName, fnt, 127, sngY + 1, 30, StringAlignment.Near)
         subText(g, Format(decValue, "#,##0"), fnt, 155, sngY + 1, 38, StringAlignment.Far)
-        g.DrawLine(Pens.LightGray, 125, sngY + LINE_H, 195, sngY + LINE_H)
+        g.DrawLine(mpenThin, 125, sngY + LINE_H, 195, sngY + LINE_H)
     End Sub
 #End Region
 
@@ -229,9 +248,14 @@ Public Class rptNorretra
             sf.Alignment = enmAlign
             sf.Trimming = StringTrimming.EllipsisCharacter
             ' 高さは代替フォント（和文）の行間も入るよう文字サイズの2倍(mm)とする
-            g.DrawString(strText, fnt, Brushes.Black, New RectangleF(sngX, sngY, sngW, fnt.SizeInPoints * 25.4! / 72.0! * 2.0!), sf)
+            g.DrawString(strText, fnt, Brushes.Black, New RectangleF(sngX, sngY, sngW, fnt.Size * 2.0!), sf)
         End Using
     End Sub
+
+    ''' <summary>ポイント指定のフォントを mm 単位で作る</summary>
+    Private Function fncFont(ByVal sngPoint As Single, ByVal enmStyle As FontStyle) As Font
+        Return New Font(FONT_NAME, sngPoint * 25.4! / 72.0!, enmStyle, GraphicsUnit.World)
+    End Function
 
     Private Function fncStr(ByVal dtr As DataRow, ByVal strCol As String) As String
         If IsDBNull(dtr(strCol)) Then Return ""

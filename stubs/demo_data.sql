@@ -88,3 +88,14 @@ INSERT INTO tanto (kaisya, cd, nm, password, kengen) VALUES (1, 2, '管理 花�
 -- その他名称：相手先 1～3（91～93）
 INSERT INTO sname (kaisya, main, sub, nm) VALUES
     (1, 91, 1, '都内'), (1, 91, 2, '近県'), (1, 92, 1, '小売'), (1, 93, 1, 'Ａランク');
+
+-- ==========================================================================================
+-- Dialogs: slip change/delete password, EOS codes
+-- ==========================================================================================
+
+-- 伝票変更・削除パスワード 9999
+UPDATE systm SET denppass = 9999 WHERE kaisya = 1;
+
+-- EOSコード：1001 は緑茶だけ、2000 はノートとボールペン（選択）
+UPDATE syohn SET eoscd = 1001 WHERE kaisya = 1 AND cd = 4901234567894;
+UPDATE syohn SET eoscd = 2000 WHERE kaisya = 1 AND cd IN (4901234567818, 4901234567801);

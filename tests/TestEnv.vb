@@ -19,7 +19,8 @@ Public Module TestEnv
 #Region "データベース"
     ''' <summary>スキーマから作り直したデータベースに、会社・店舗・担当者・システムの行を入れる</summary>
     Public Sub NewDatabase()
-        Using cnn As New NpgsqlConnection("Host=127.0.0.1;Username=h0501ys;Password=h0501ys;Database=postgres")
+        NpgsqlConnection.ClearAllPools()
+        Using cnn As New NpgsqlConnection("Host=127.0.0.1;Username=h0501ys;Password=h0501ys;Pooling=false;Database=postgres")
             cnn.Open()
             Using cmd As New NpgsqlCommand("DROP DATABASE IF EXISTS " & DBNAME & " WITH (FORCE)", cnn) : cmd.ExecuteNonQuery() : End Using
             Using cmd As New NpgsqlCommand("CREATE DATABASE " & DBNAME, cnn) : cmd.ExecuteNonQuery() : End Using
@@ -33,7 +34,7 @@ Public Module TestEnv
     End Sub
 
     Private Function Open() As NpgsqlConnection
-        Dim cnn As New NpgsqlConnection("Host=127.0.0.1;Username=h0501ys;Password=h0501ys;Database=" & DBNAME)
+        Dim cnn As New NpgsqlConnection("Host=127.0.0.1;Username=h0501ys;Password=h0501ys;Pooling=false;Database=" & DBNAME)
         cnn.Open()
         Return cnn
     End Function
@@ -75,7 +76,10 @@ Public Module TestEnv
     ''' <summary>画面を開き、起動処理（Load・Shown）を終える</summary>
     Public Function OpenForm() As frmH0501YS
         Dim frm As New frmH0501YS
+        Answer = Nothing
+        MessageAnswer = DialogResult.OK
         frm.Show()
+        StartAnswering(frm)
         Pump()
         Return frm
     End Function
@@ -87,23 +91,43 @@ Public Module TestEnv
         Next
     End Sub
 
-    ''' <summary>ダイアログを開いている間、タイマーで Answer を呼ぶ</summary>
-    Public Sub StartAnswering()
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-                                 For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                     If frm.Modal AndAlso frm.Visible Then
-                                         Dim fld = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                         If fld IsNot Nothing Then
-                                             Messages.Add(CStr(fld.GetValue(frm)))
-                                             frm.DialogResult = If(frm.AcceptButton IsNot Nothing, frm.AcceptButton.DialogResult, DialogResult.OK)
-                                         ElseIf Answer IsNot Nothing Then
-                                             Answer(frm)
-                                         End If
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
+    ''' <summary>メッセージへの答え（YesNo の問いには Yes か No）</summary>
+    Public MessageAnswer As DialogResult = DialogResult.OK
+    Private ReadOnly mlstAnswered As New List(Of Form)
+
+    ''' <summary>
+    ''' モーダルの間も動くよう、別スレッドから画面スレッドへ答えを送り続ける
+    ''' （Mono ではメッセージボックスの間フォームのタイマーが動かない）
+    ''' </summary>
+    Public Sub StartAnswering(ByVal frmMain As Form)
+        Messages.Clear()
+        Dim thd As New Threading.Thread(Sub()
+                                            Do While Not frmMain.IsDisposed
+                                                Threading.Thread.Sleep(150)
+                                                Try
+                                                    frmMain.BeginInvoke(New Action(AddressOf AnswerDialogs))
+                                                Catch
+                                                    Exit Do
+                                                End Try
+                                            Loop
+                                        End Sub) With {.IsBackground = True}
+        thd.Start()
+    End Sub
+
+    Private Sub AnswerDialogs()
+        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not frm.Modal OrElse Not frm.Visible OrElse mlstAnswered.Contains(frm) Then Continue For
+            mlstAnswered.Add(frm)
+            Dim fld = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            If fld IsNot Nothing Then
+                Messages.Add(CStr(fld.GetValue(frm)))
+                frm.DialogResult = MessageAnswer
+            ElseIf Answer IsNot Nothing Then
+                Answer(frm)
+            Else
+                frm.DialogResult = DialogResult.Cancel
+            End If
+        Next
     End Sub
 
     ''' <summary>画面の非公開メソッドを呼ぶ（キー操作・イベント処理）</summary>

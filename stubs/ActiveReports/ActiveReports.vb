@@ -4,7 +4,7 @@ Imports System.IO
 Namespace GrapeCity.ActiveReports
 
     ''' <summary>
-    ''' 帳票の基底クラス。派生クラスは MakePages で AddPage が返す Graphics（単位 mm）に各ページを描く。
+    ''' 帳票の基底クラス。派生クラスは MakePages で AddPage が返す Graphics（座標・フォント・ペン幅とも mm）に各ページを描く。
     ''' </summary>
     Public MustInherit Class SectionReport
         Inherits System.ComponentModel.Component
@@ -41,7 +41,7 @@ Namespace GrapeCity.ActiveReports
         Protected MustOverride Sub MakePages()
 
         ''' <summary>
-        ''' 白紙のページを追加し、その描画先（単位 mm）を返す
+        ''' 白紙のページを追加し、その描画先（1単位 = 1mm）を返す
         ''' </summary>
         Protected Function AddPage() As Graphics
             If mgrpPage IsNot Nothing Then mgrpPage.Dispose()
@@ -49,7 +49,8 @@ Namespace GrapeCity.ActiveReports
             bmp.SetResolution(PAGE_DPI, PAGE_DPI)
             mgrpPage = Graphics.FromImage(bmp)
             mgrpPage.Clear(Color.White)
-            mgrpPage.PageUnit = GraphicsUnit.Millimeter
+            ' 座標は mm（フォントは GraphicsUnit.World で mm 指定、ペン幅も mm）
+            mgrpPage.ScaleTransform(PAGE_DPI / 25.4!, PAGE_DPI / 25.4!)
             mgrpPage.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
             mobjDocument.Pages.Add(bmp)
             Return mgrpPage

@@ -85,11 +85,12 @@ Namespace FrmMs_Get
                 Case 5 : strSQL = "SELECT CD, NM FROM BUMON WHERE KAISYA = :KAISYA"
                 Case 13 : strSQL = "SELECT SUB AS CD, NM FROM SNAME WHERE KAISYA = :KAISYA AND MAIN = " & mintInMasterSub
                 Case 14 : strSQL = "SELECT CD, NM FROM TANTO WHERE KAISYA = :KAISYA"
-                Case 22 : strSQL = "SELECT CCD AS CD, NM FROM KMF WHERE KAISYA = :KAISYA AND DELDATE = 0"
+                Case 22 : strSQL = "SELECT CCD AS CD, NM FROM KMF WHERE KAISYA = :KAISYA"
                 Case Else
                     MessageBox.Show("このマスタは検索できません (" & mintInMaster & ")", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
             End Select
+            strSQL &= " AND DELDATE = 0"
             If txtCond1 IsNot Nothing Then
                 strSQL &= " AND " & If(mintInMaster = 13, "SUB", If(mintInMaster = 22, "CCD", "CD")) & " BETWEEN :FROM1 AND :TO1"
             End If
@@ -103,7 +104,7 @@ Namespace FrmMs_Get
                                                     , "FROM1", fncToLng(txtCond1(0).Text), "TO1", fncToLng(txtCond1(1).Text)), "コード", "名称")
                 End If
             Catch ex As Exception
-                MessageBox.Show(ex.ToString, "マスタ検索", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(ex.Message, "マスタ検索", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End Sub
 #End Region

@@ -40,7 +40,7 @@ Namespace FrmSyCata_Get
                     dtb = fncGetTable(mcnnDefault,
                         "SELECT C.KAISYA, C.NM, C.JAN, MAX(S.NM) AS SYOHN_NM FROM SYCATA C" &
                         " LEFT JOIN SYOHN S ON S.KAISYA = C.KAISYA AND S.CD = C.JAN" &
-                        " WHERE C.KAISYA = :KAISYA GROUP BY C.KAISYA, C.NM, C.JAN ORDER BY C.NM, C.JAN", "KAISYA", mintDefaultKaisya)
+                        " WHERE C.KAISYA = :KAISYA AND C.DELDATE = 0 GROUP BY C.KAISYA, C.NM, C.JAN ORDER BY C.NM, C.JAN", "KAISYA", mintDefaultKaisya)
                 Else
                     ' 呼出し元の行（同じカタログ番号の複数ＪＡＮ）に商品名を付ける
                     Me.Text = "カタログ番号 " & Nm & " の商品選択"

@@ -33,6 +33,7 @@ Friend Module modDialogs
             .StandardTab = True
         End With
 
+        pnlBtn.Width = frm.ClientSize.Width
         btnOK.Text = "OK"
         btnOK.SetBounds(frm.ClientSize.Width - 200, 8, 90, 28)
         btnOK.Anchor = AnchorStyles.Top Or AnchorStyles.Right
@@ -106,8 +107,9 @@ Friend Module modDialogs
             dgv.Rows.Add(dtr.ItemArray)
         Next
         dgv.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
+        If 0 < dgv.Columns.Count Then dgv.Columns(dgv.Columns.Count - 1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
         If 0 < dgv.Rows.Count Then
-            dgv.CurrentCell = dgv.Rows(0).Cells(dgv.Columns.GetFirstColumn(DataGridViewElementStates.Visible).Index)
+            dgv.CurrentCell = dgv.Rows(0).Cells(dgv.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.Visible).Index)
         End If
     End Sub
 

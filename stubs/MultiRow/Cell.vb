@@ -13,7 +13,7 @@ Namespace GrapeCity.Win.MultiRow
 
         Friend mintIndex As Integer = -1
         Private mobjValue As Object
-        Private mobjStyle As New CellStyle
+        Private mobjStyle As New CellStyle With {.mobjOwner = Me}
 
         Public Property Name As String = ""
         Public Property Location As Point
@@ -28,6 +28,7 @@ Namespace GrapeCity.Win.MultiRow
             End Get
             Set(ByVal objStyle As CellStyle)
                 mobjStyle = If(objStyle, New CellStyle)
+                mobjStyle.mobjOwner = Me
                 subRefresh()
             End Set
         End Property
@@ -51,7 +52,7 @@ Namespace GrapeCity.Win.MultiRow
             End Get
         End Property
 
-        Private Sub subRefresh()
+        Friend Sub subRefresh()
             If DataGridView IsNot Nothing AndAlso RowIndex >= 0 Then DataGridView.InvalidateCell(Me)
         End Sub
 
@@ -96,6 +97,7 @@ Namespace GrapeCity.Win.MultiRow
             objCell.mintIndex = mintIndex
             objCell.mobjValue = mobjValue
             objCell.mobjStyle = mobjStyle.fncClone()
+            objCell.mobjStyle.mobjOwner = objCell
             Return objCell
         End Function
 
@@ -288,7 +290,12 @@ Namespace GrapeCity.Win.MultiRow
             BorderStyle = BorderStyle.None
             InterceptArrowKeys = False
             For Each objCtl As Control In Controls
-                If Not TypeOf objCtl Is TextBoxBase Then objCtl.Visible = False
+                If Not TypeOf objCtl Is TextBoxBase Then
+                    objCtl.Visible = False
+                ElseIf Type.GetType("Mono.Runtime") IsNot Nothing Then
+                    'Mono の NumericUpDown は中の文字欄のダブルクリックを自分の DoubleClick にしないので渡す
+                    AddHandler objCtl.DoubleClick, Sub(sender As Object, e As EventArgs) OnDoubleClick(e)
+                End If
             Next
         End Sub
 

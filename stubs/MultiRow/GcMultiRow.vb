@@ -152,6 +152,7 @@ Namespace GrapeCity.Win.MultiRow
         Private mintCol As Integer = -1
         Private mblnActive As Boolean                            'カレントセルに入っている（CellEnter 済み）
         Private mblnValidating As Boolean
+        Private mblnFocusOut As Boolean                          'フォーカスが外へ出る途中
         Private mblnMouse As Boolean
         Private mblnReadOnly As Boolean
         Private mintSeq As Integer                               'セル移動の通番（CellEnter 中の移動の検出）
@@ -304,7 +305,7 @@ Namespace GrapeCity.Win.MultiRow
                 Next
                 lstSave.Add(dicRow)
             Next
-            subEndEdit(False)
+            subEndEdit(True)
             mblnActive = False
             mintRow = -1
             mintCol = -1
@@ -336,7 +337,7 @@ Namespace GrapeCity.Win.MultiRow
                 Columns.Add(objCol)
                 mintTabKey(objCell.mintIndex) = objCell.TabIndex * 10000 + objCell.mintIndex
                 If objCell.TabStop Then mlstTabOrder.Add(objCell.mintIndex)
-                intHeight = Math.Max(intHeight, objCell.Size.Height)
+                If Not TypeOf objCell Is RowHeaderCell Then intHeight = Math.Max(intHeight, objCell.Size.Height)
             Next
             mlstTabOrder.Sort(Function(a, b) mintTabKey(a).CompareTo(mintTabKey(b)))
             ColumnHeadersHeight = 28
@@ -394,6 +395,7 @@ Namespace GrapeCity.Win.MultiRow
         '検証してから指定のセルへ移る
         Private Sub subMoveTo(ByVal intRow As Integer, ByVal intCol As Integer)
             If intRow < 0 OrElse intRow >= MyBase.RowCount OrElse intCol < 0 OrElse intCol >= ColumnCount Then Return
+            If Not Me(intRow, intCol).Selectable Then Return
             If intRow = mintRow AndAlso intCol = mintCol Then
                 If Not mblnActive AndAlso ContainsFocus Then subActivate()
                 Return
@@ -529,7 +531,7 @@ Namespace GrapeCity.Win.MultiRow
             If objEditor Is Nothing Then Return
             mobjEditor = Nothing
             If blnCommit AndAlso mintRow >= 0 AndAlso mintRow < MyBase.RowCount Then CurrentCell.subCommit(objEditor)
-            If blnFocusGrid AndAlso objEditor.ContainsFocus Then MyBase.Focus()
+            If blnFocusGrid AndAlso Not mblnFocusOut AndAlso objEditor.ContainsFocus Then MyBase.Focus()
             objEditor.Visible = False
         End Sub
 
@@ -559,7 +561,6 @@ Namespace GrapeCity.Win.MultiRow
         'クリックしたセルへ移る。チェックボックスなら CellContentClick。
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             Dim objHit As HitTestInfo = HitTest(e.X, e.Y)
-            Console.Error.WriteLine("DBG mousedown " & e.X & "," & e.Y & " " & objHit.Type.ToString & " r=" & objHit.RowIndex & " c=" & objHit.ColumnIndex)
             If objHit.Type <> DataGridViewHitTestType.Cell OrElse e.Button <> MouseButtons.Left Then Return
             Dim objCell As Cell = Me(objHit.RowIndex, objHit.ColumnIndex)
             If Not objCell.Selectable Then Return
@@ -594,10 +595,15 @@ Namespace GrapeCity.Win.MultiRow
         'フォーカスが外れるときはカレントセルを検証する（Cancel なら留まる）
         Protected Overrides Sub OnValidating(ByVal e As CancelEventArgs)
             If mblnActive AndAlso Not mblnValidating Then
-                If Not fncLeave(True) Then
-                    e.Cancel = True
-                    Return
-                End If
+                mblnFocusOut = True
+                Try
+                    If Not fncLeave(True) Then
+                        e.Cancel = True
+                        Return
+                    End If
+                Finally
+                    mblnFocusOut = False
+                End Try
             End If
             MyBase.OnValidating(e)
         End Sub

@@ -104,10 +104,63 @@ Namespace GrapeCity.Win.MultiRow
     ''' GradientStyle を指定したセルは交互行スタイルより自分の BackColor を優先する。他は受け取るだけ。
     ''' </summary>
     Public Class CellStyle
-        Public BackColor As Color = Color.Empty
-        Public ForeColor As Color = Color.Empty
-        Public Font As Font
-        Public TextAlign As MultiRowContentAlignment = MultiRowContentAlignment.NotSet
+        Friend mobjOwner As Cell                     'このスタイルを持つセル（変更したら描き直す）
+        Private mcolBack As Color = Color.Empty
+        Private mcolFore As Color = Color.Empty
+        Private mobjFont As Font
+        Private menmAlign As MultiRowContentAlignment = MultiRowContentAlignment.NotSet
+        Private menmGradient As GradientStyle = GradientStyle.None
+
+        Public Property BackColor As Color
+            Get
+                Return mcolBack
+            End Get
+            Set(ByVal colValue As Color)
+                mcolBack = colValue
+                subChanged()
+            End Set
+        End Property
+
+        Public Property ForeColor As Color
+            Get
+                Return mcolFore
+            End Get
+            Set(ByVal colValue As Color)
+                mcolFore = colValue
+                subChanged()
+            End Set
+        End Property
+
+        Public Property Font As Font
+            Get
+                Return mobjFont
+            End Get
+            Set(ByVal objValue As Font)
+                mobjFont = objValue
+                subChanged()
+            End Set
+        End Property
+
+        Public Property TextAlign As MultiRowContentAlignment
+            Get
+                Return menmAlign
+            End Get
+            Set(ByVal enmValue As MultiRowContentAlignment)
+                menmAlign = enmValue
+                subChanged()
+            End Set
+        End Property
+
+        Public Property GradientStyle As GradientStyle
+            Get
+                Return menmGradient
+            End Get
+            Set(ByVal enmValue As GradientStyle)
+                menmGradient = enmValue
+                subChanged()
+            End Set
+        End Property
+
         Public ImageAlign As MultiRowContentAlignment
         Public TextAngle As Single
         Public TextEffect As TextEffect
@@ -120,9 +173,12 @@ Namespace GrapeCity.Win.MultiRow
         Public DisabledBackColor As Color = Color.Empty
         Public ImeMode As ImeMode = ImeMode.NoControl
         Public ImeSentenceMode As ImeSentenceMode
-        Public GradientStyle As GradientStyle = GradientStyle.None
         Public GradientColors As Color()
         Public GradientDirection As GradientDirection
+
+        Private Sub subChanged()
+            If mobjOwner IsNot Nothing Then mobjOwner.subRefresh()
+        End Sub
 
         Friend Function fncClone() As CellStyle
             Return DirectCast(MemberwiseClone(), CellStyle)
