@@ -41,6 +41,12 @@ Public Module modSub
         gobjSName = New clsSNAME.mclsSNAME(cnnMate)
         gobjPassWord = New FrmPassWard.mfrmPassWord
         gFrmMs_Get = New FrmMs_Get.mFrmMs_Get
+        '検索・パスワード画面の接続
+        FrmMs_Get.mFrmMs_Get.mcnnDefault = cnnMate
+        FrmSyCata_Get.mfrmSyCata_Get.mcnnDefault = cnnMate
+        FrmSyCata_Get.mfrmSyCata_Get.mintDefaultKaisya = gintIni会社
+        FrmPassWard.frmPassW.mcnnDefault = cnnMate
+        FrmPassWard.frmPassW.mintDefaultKaisya = gintIni会社
         Return True
     End Function
 

@@ -72,7 +72,7 @@ Public Class rptNorretra
             If intPage = intPageMax Then
                 sub合計印字(g, lstRows, sngY)
             Else
-                subText(g, "次頁へ続く", mfntNormal, 150, sngY + 2, 50, StringAlignment.Far)
+                subText(g, "次頁へ続く", mfntNormal, 145, sngY + 2, 50, StringAlignment.Far)
             End If
         Next
     End Sub
