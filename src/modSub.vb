@@ -26,6 +26,8 @@ Public Module modSub
         'マスタ・伝票オブジェクト
         Dim cnnMate As Oracle.DataAccess.Client.OracleConnection = gobjCommDB.mcnnMate
         gobjURTZ = New clsURTZ.ClsURTZ(cnnMate)
+        gobjURTZ.mintKaisya = gintIni会社
+        gobjURTZ.mintTNMTNO = gintIni端末
         gobjJYTZM = New clsJYTZM.ClsJYTZM(cnnMate)
         gobjSYOHN = New clsSYOHN.mclsSYOHN(cnnMate)
         gobjBumon = New clsBUMON.mclsBUMON(cnnMate)

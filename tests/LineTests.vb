@@ -28,16 +28,35 @@ Public Class LineTests
         Return frm
     End Function
 
+    ''' <summary>3 行（顧客単価・掛率区分の掛率・部門）を入れる</summary>
+    Friend Shared Function OpenThreeLines() As frmH0501YS
+        Dim frm = OpenLines()
+        EnterCell(frm, 0, "JAN", "4901234567894")
+        EnterCell(frm, 0, "KOSU", "1")
+        EnterCell(frm, 1, "JAN", "4901234567801")
+        EnterCell(frm, 1, "KOSU", "1")
+        EnterCell(frm, 2, "JAN", "0")
+        EnterCell(frm, 2, "BUMON", "10")
+        EnterCell(frm, 2, "HKIN", "1000")
+        EnterCell(frm, 2, "KOSU", "1")
+        Return frm
+    End Function
+
     <Fact>
     Public Sub 顧客単価と掛率と部門の行で合計と税率別の税が出る()
-        Dim frm = OpenLines()
+        Dim frm = OpenThreeLines()
         Try
-            EnterCell(frm, 0, "JAN", "4901234567894")
-            Dim lst As New List(Of String)
-            For i = 0 To frm.mrsMeisai.Rows(0).Cells.Count - 1
-                lst.Add(frm.mrsMeisai(0, i).Name & "=" & CStr(frm.mrsMeisai(0, i).Value))
-            Next
-            IO.File.WriteAllText("/tmp/out.txt", String.Join(" ", lst) & " | " & frm.lblTURkei.Text & " " & frm.lblTtax.Text & " " & frm.lblTotal.Text & " msgs:" & String.Join(";", Messages) & " cur:" & frm.mrsMeisai.CurrentCell.Name)
+            '顧客単価 300（定価 500）、掛率 80%（定価 1000）、部門の売価 1000
+            Assert.Equal({300D, 800D, 1000D}, {0, 1, 2}.Select(Function(r) CDec(frm.mrsMeisai(r, "URKIN").Value)))
+            Assert.Equal({"外10%", "外8%", "外10%"}, {0, 1, 2}.Select(Function(r) CStr(frm.mrsMeisai(r, "TAX").Value)))
+            Assert.Equal("部門扱い", frm.mrsMeisai(2, "JAN_NM").Value)
+            Assert.Equal("2,100", frm.lblTURkei.Text)
+            Assert.Equal("194", frm.lblTtax.Text)
+            Assert.Equal("2,294", frm.lblTotal.Text)
+            Dim dtbTax As DataTable = frm.subAdd売上合計_区分0(0, True)
+            Assert.Equal(130D, CDec(dtbTax.Select("TaxRate = 10")(0)("STax")))
+            Assert.Equal(64D, CDec(dtbTax.Select("TaxRate = 8")(0)("STax")))
+            Assert.Empty(Messages)
         Finally
             frm.Dispose()
         End Try
