@@ -7,9 +7,9 @@ Imports Npgsql
 ''' </summary>
 Public Module TestEnv
 
-    Public Const DBNAME As String = "h0501ys_test"
+    Public ReadOnly DBNAME As String = If(Environment.GetEnvironmentVariable("H0501YS_TEST_DB"), "h0501ys_test")
     Private ReadOnly mstrRoot As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(TestEnv).Assembly.Location), "..", "..", "..", ".."))
-    Public ReadOnly WorkDir As String = Path.Combine(Path.GetTempPath(), "h0501ys_test")
+    Public ReadOnly WorkDir As String = Path.Combine(Path.GetTempPath(), DBNAME)
 
     ''' <summary>ダイアログへの応答（開いた画面を受け取る）</summary>
     Public Answer As Action(Of Form)
