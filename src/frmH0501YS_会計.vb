@@ -127,6 +127,8 @@ Public Class frmH0501YS_会計
     Private Sub btnYes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnYes.Click
         '小計値引の確定（不正時はボタンに来る前に Validating で止まる）
         If Not Me.ValidateChildren() Then Exit Sub
+        '合計行を新しく作る（前の伝票の入金・税率別行を残さない）
+        ReDim gudtGoukei(1)
         Me.DialogResult = DialogResult.Yes
         Me.Close()
     End Sub
