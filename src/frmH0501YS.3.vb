@@ -542,6 +542,7 @@ Partial Public Class frmH0501YS
     End Function
 
     Private Function gdtbPrintToNorretra(ByVal src As DataTable) As DataTable
+        SetSNAME_NM(src)    '相手先名（SKUBN1～3）
         ' These columns receive new text and values below, so they are made writable and widened.
         src.Columns("DENP_TYPE").ReadOnly = False
         src.Columns("TITLE").ReadOnly = False

@@ -5,10 +5,10 @@
 Public Class HeaderTests
 
     ''' <summary>顧客 1001（端数 1・掛率区分 1）のいるデータベースで画面を開き、ヘッダーを入れる</summary>
-    Friend Shared Function OpenWithHeader(Optional ByVal strDenp As String = "") As frmH0501YS
+    Friend Shared Function OpenWithHeader(Optional ByVal strDenp As String = "", Optional ByVal intPrintMode As Integer = 0) As frmH0501YS
         NewDatabase()
         Sql("INSERT INTO kmf (kaisya, cd, ccd, nm, taxcomp, bkkubn) VALUES (1, 1001, 1001, '山田商店', 1, 1);")
-        WriteSettings()
+        WriteSettings(intPrintMode:=intPrintMode)
         Dim frm = OpenForm()
         frm.txt顧客.Text = "1001"
         CallPrivate(frm, "txt顧客_Validated", frm.txt顧客, EventArgs.Empty)

@@ -39,9 +39,10 @@ Public Module TestEnv
         Return cnn
     End Function
 
-    ''' <summary>SQL を実行する</summary>
-    Public Sub Sql(ByVal strSQL As String)
+    ''' <summary>SQL を実行する（値は @p0, @p1 … で渡す）</summary>
+    Public Sub Sql(ByVal strSQL As String, ParamArray args() As Object)
         Using cnn = Open(), cmd As New NpgsqlCommand(strSQL, cnn)
+            For i As Integer = 0 To args.Length - 1 : cmd.Parameters.AddWithValue("p" & i, args(i)) : Next
             cmd.ExecuteNonQuery()
         End Using
     End Sub
@@ -56,7 +57,7 @@ Public Module TestEnv
 
 #Region "設定"
     ''' <summary>共通設定ファイル（会社1・店舗1・端末5・担当者7）と画面定義を作業フォルダへ置く</summary>
-    Public Sub WriteSettings(Optional ByVal strExtra As String = "")
+    Public Sub WriteSettings(Optional ByVal strExtra As String = "", Optional ByVal intPrintMode As Integer = 0)
         Directory.CreateDirectory(Path.Combine(WorkDir, "INI"))
         File.Copy(Path.Combine(mstrRoot, "src", "INI", "H0501YS_売上入力.xml"), Path.Combine(WorkDir, "INI", "H0501YS_売上入力.xml"), True)
         Dim strCommon As String = Path.Combine(WorkDir, "INI", "NnsCommon.xml")
@@ -65,7 +66,7 @@ Public Module TestEnv
             "<Xml会社>1</Xml会社><Xml店舗>1</Xml店舗><Xml端末>5</Xml端末><Xml担当者>7</Xml担当者><Xml担当Level>1</Xml担当Level>" &
             "<Xml処理店舗>99999</Xml処理店舗><XmlCSV_WRITE_PATHLast></XmlCSV_WRITE_PATHLast>" &
             "<XmlDataSource>127.0.0.1:5432/" & DBNAME & "</XmlDataSource><XmlUserId>h0501ys</XmlUserId><XmlPassword>h0501ys</XmlPassword>" &
-            "<XmlSYS_TYPE>0</XmlSYS_TYPE><XmlMultipleTax>1</XmlMultipleTax><XmlPrintMode>0</XmlPrintMode>" & strExtra & "</XmlCommon>")
+            "<XmlSYS_TYPE>0</XmlSYS_TYPE><XmlMultipleTax>1</XmlMultipleTax><XmlPrintMode>" & intPrintMode & "</XmlPrintMode>" & strExtra & "</XmlCommon>")
         Environment.SetEnvironmentVariable("NNS_COMMON_XML", strCommon)
         Environment.SetEnvironmentVariable("NNS_PRINTER_DIR", Path.Combine(WorkDir, "PRINTER"))
         gstrAPL_PATH = WorkDir
@@ -115,6 +116,7 @@ Public Module TestEnv
     End Sub
 
     Private Sub AnswerDialogs()
+        mlstAnswered.RemoveAll(Function(f) Not f.Visible)   '閉じた画面（既定のインスタンス等）は次に開いた時にまた答える
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not frm.Modal OrElse Not frm.Visible OrElse mlstAnswered.Contains(frm) Then Continue For
             mlstAnswered.Add(frm)
