@@ -118,6 +118,8 @@ Public Module TestEnv
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not frm.Modal OrElse Not frm.Visible OrElse mlstAnswered.Contains(frm) Then Continue For
             mlstAnswered.Add(frm)
+            '閉じたら忘れる（同じ画面をまた開くと、また答える）
+            AddHandler frm.VisibleChanged, Sub(s, e) If Not frm.Visible Then mlstAnswered.Remove(frm)
             Dim fld = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             If fld IsNot Nothing Then
                 Messages.Add(CStr(fld.GetValue(frm)))
