@@ -116,7 +116,6 @@ Public Module TestEnv
     End Sub
 
     Private Sub AnswerDialogs()
-        mlstAnswered.RemoveAll(Function(f) Not f.Visible)   '閉じた画面（既定のインスタンス等）は次に開いた時にまた答える
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not frm.Modal OrElse Not frm.Visible OrElse mlstAnswered.Contains(frm) Then Continue For
             mlstAnswered.Add(frm)
