@@ -116,8 +116,6 @@ Public Module TestEnv
     End Sub
 
     Private Sub AnswerDialogs()
-        '閉じたダイアログは忘れる（同じ画面を再び開く検索・パスワード画面にも答える）
-        mlstAnswered.RemoveAll(Function(f) f.IsDisposed OrElse Not f.Visible)
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not frm.Modal OrElse Not frm.Visible OrElse mlstAnswered.Contains(frm) Then Continue For
             mlstAnswered.Add(frm)
