@@ -20,8 +20,7 @@ Public Class DataTests
             "(1, 20261215, 1, 905, 1, 1001, 20261215, 1, 10, 4901234567894, 1, 300), (1, 20261215, 1, 905, 1, 1001, 20261215, 1, 20, 4909999999999, 2, 150)," &
             "(1, 20261215, 1, 906, 1, 1001, 20261215, 2, 10, 4901234567894, 1, 300);")
         WriteSettings()
-        Dim frm = OpenForm()
-        Try
+        Using frm = OpenForm()
             Dim dtbPrint As DataTable = Nothing
             Assert.Equal(2, gobjURTZ.FncSQL_DataTable_EXEC(CStr(CallPrivate(frm, "fncMakePrintSQL", 20261201, 20261231)), dtbPrint))
             Assert.Equal({1, 1}, dtbPrint.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("DENP"))))
@@ -33,15 +32,12 @@ Public Class DataTests
             Assert.Equal(2, gobjURTZ.FncSQL_DataTable_EXEC(CStr(CallPrivate(frm, "fncMakePrintTaxSQL", 20261201, 20261231)), dtbTax))
             Assert.Equal(100D, CDec(dtbTax.Rows.Find({1, 20261215, 1, 10})("STax")))
             Assert.Equal(500D, CDec(dtbTax.Rows.Find({1, 20261215, 1, 8})("STaxedAmount")))
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 原価率は2か月の売上から出し振替の設定で移動を足し売上が無ければ初期値()
-        Dim frm = HeaderTests.OpenWithHeader()
-        Try
+        Using frm = HeaderTests.OpenWithHeader()
             '期間内 600/1000、期間外（2か月より前）と別部門は入れない。移動 11・12 で 100/500
             Sql("UPDATE systm SET genkaritu = 65;" &
                 "INSERT INTO sitzm (kaisya, s_date, tenpo, bumon, kubn, dkei, ukei) VALUES " &
@@ -53,22 +49,17 @@ Public Class DataTests
             Sql("UPDATE systm SET furikae = 1;")
             fncInitDB()
             Assert.Equal(46.66D, frm.Get原価率(10))  '700 / 1500 の小数2桁切捨て
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub フルキーの伝票件数は削除した伝票を数えない()
-        Dim frm = HeaderTests.OpenWithHeader("3")
-        Try
+        Using frm = HeaderTests.OpenWithHeader("3")
             Sql(SlipRows(3, 905, 5, 20261216))
             Assert.Equal(0, CInt(CallPrivate(frm, "fncGetDenpCount", True)))
             Sql(SlipRows(3, 905, 5, 0))
             Assert.Equal(3, CInt(CallPrivate(frm, "fncGetDenpCount", True)))
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -79,15 +70,12 @@ Public Class DataTests
             "(1, 20261201, 1, 50, 1, 0, 0), (1, 20261201, 1, 50, 2, 0, 0), (1, 20261202, 1, 50, 1, 20261210, 0), (1, 20261203, 2, 50, 1, 0, 20261210)," &
             "(1, 20261201, 1, 51, 1, 0, 0), (1, 20261202, 2, 51, 1, 0, 0);")
         WriteSettings()
-        Dim frm = OpenForm()
-        Try
+        Using frm = OpenForm()
             Dim lstKey = CType(CallPrivate(frm, "fncCheckSEQ", 50), List(Of frmH0501YS.DenpKey))
             Assert.Equal({"20261201/1/50"}, lstKey.Select(Function(k) k.s_date & "/" & k.tenpo & "/" & k.seq))
             Assert.Equal(2, CType(CallPrivate(frm, "fncCheckSEQ", 51), List(Of frmH0501YS.DenpKey)).Count)
             Assert.Empty(CType(CallPrivate(frm, "fncCheckSEQ", 52), List(Of frmH0501YS.DenpKey)))
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
 End Class

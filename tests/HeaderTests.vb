@@ -20,30 +20,24 @@ Public Class HeaderTests
 
     <Fact>
     Public Sub 空白の伝票番号でEnterすると採番して明細を開く()
-        Dim frm = OpenWithHeader()
-        Try
+        Using frm = OpenWithHeader()
             Assert.Equal("山田商店", frm.lbl顧客NM.Text)
             PressEnter(frm, "txtDenp_KeyDown", frm.txtDenp)
             Assert.Equal("1", frm.txtDenp.Text)
             Assert.Equal(1, frm.mrsMeisai.RowCount)
             Assert.False(frm.txtTenpo.Enabled)
             Assert.Empty(Messages)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 既にある伝票番号は断る()
-        Dim frm = OpenWithHeader("3")
-        Try
+        Using frm = OpenWithHeader("3")
             Sql("INSERT INTO urtzt (kaisya, s_date, tenpo, regno, kubn, kyaku, ddate, denp, dkubn) VALUES (1, 20261215, 1, 905, 1, 1001, 20261215, 3, 0);")
             PressEnter(frm, "txtDenp_KeyDown", frm.txtDenp)
             Assert.Equal(0, frm.mrsMeisai.RowCount)
             Assert.Contains("既にこの伝票はあります。 処理を中止します。", Messages)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
 End Class

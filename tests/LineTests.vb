@@ -61,8 +61,7 @@ Public Class LineTests
 
     <Fact>
     Public Sub 顧客単価と掛率と部門の行で合計と税率別の税が出る()
-        Dim frm = OpenThreeLines()
-        Try
+        Using frm = OpenThreeLines()
             '顧客単価 300（定価 500）、掛率 80%（定価 1000）、部門の売価 1000
             Assert.Equal({300D, 800D, 1000D}, {0, 1, 2}.Select(Function(r) CDec(frm.mrsMeisai(r, "URKIN").Value)))
             Assert.Equal({"外10%", "外8%", "外10%"}, {0, 1, 2}.Select(Function(r) CStr(frm.mrsMeisai(r, "TAX").Value)))
@@ -74,15 +73,12 @@ Public Class LineTests
             Assert.Equal(130D, CDec(dtbTax.Select("TaxRate = 10")(0)("STax")))
             Assert.Equal(64D, CDec(dtbTax.Select("TaxRate = 8")(0)("STax")))
             Assert.Empty(Messages)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub F10で行の二つの税率を入れ替え合計が追う()
-        Dim frm = OpenLines()
-        Try
+        Using frm = OpenLines()
             '税番号 3 は伝票日 2026/12/15 に 8%（翌日から 5%）。商品は自身の税番号、部門 30 は部門の税番号
             Sql("INSERT INTO taxmf (kaisya, cd, sdate, nm, ritu) VALUES (1, 3, 20191001, '軽減', 8), (1, 3, 20261216, '軽減2', 5);" &
                 "INSERT INTO bumon (kaisya, cd, nm, taxno1, taxno2) VALUES (1, 30, '菓子', 1, 3);" &
@@ -109,15 +105,12 @@ Public Class LineTests
             Assert.Equal("外10%", frm.mrsMeisai(0, "TAX").Value)
             Assert.Equal("170", frm.lblTtax.Text)
             Assert.Empty(Messages)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub JANの誤りと未登録の商品部門カタログを断り一件のカタログはJANを入れる()
-        Dim frm = OpenLines()
-        Try
+        Using frm = OpenLines()
             Sql("INSERT INTO sycata (kaisya, nm, jan) VALUES (1, 'A-1', 4901234567894);")
             EnterCell(frm, 0, "JAN", "4901234567890")
             EnterCell(frm, 0, "JAN", "4909999999998")
@@ -130,15 +123,12 @@ Public Class LineTests
             Assert.Equal("雑貨", frm.mrsMeisai(0, "BUMON_NM").Value)
             Assert.Equal({"4901234567894", "湯呑", "300"}, Cells(frm, "JAN", 1).Concat(Cells(frm, "JAN_NM", 1)).Concat(Cells(frm, "URKIN", 1)))
             Assert.Equal(3, frm.mrsMeisai.RowCount)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 課税区分の外税内税非課税で金額と税が分かれる()
-        Dim frm = OpenLines()
-        Try
+        Using frm = OpenLines()
             '定価 1010 の掛率 85% = 858.5 は顧客の端数処理 1（四捨五入）で 859
             Sql("INSERT INTO syohn (kaisya, tenpo, cd, nm, teika, bumon, uritax) VALUES " &
                 "(1, 0, 4901234567832, '外', 1010, 10, 0), (1, 0, 4901234567849, '内', 1010, 10, 1), (1, 0, 4901234567856, '非', 1010, 10, 2);" &
@@ -157,15 +147,12 @@ Public Class LineTests
             Assert.Equal({86D, 78D}, {"STax", "UTax"}.Select(Function(c) CDec(dtbTax.Select("TaxRate = 10")(0)(c))))
             Assert.Equal(859D, CDec(dtbTax.Select("TaxRate = 0")(0)("HTaxedAmount")))
             Assert.Empty(Messages)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 掛率は顧客の端数処理で値引率はシステムの値引端数処理で丸める()
-        Dim frm = OpenLines("UPDATE kmf SET taxcomp = 0; UPDATE systm SET nebiki_hasu = 2;")   '切捨て・切上げ
-        Try
+        Using frm = OpenLines("UPDATE kmf SET taxcomp = 0; UPDATE systm SET nebiki_hasu = 2;")   '切捨て・切上げ
             Sql("INSERT INTO syohn (kaisya, tenpo, cd, nm, teika, bumon, ukin, ukins) VALUES (1, 0, 4901234567825, '盆', 1234, 10, 1234, 1357);")
             EnterCell(frm, 0, "JAN", "4901234567825")
             EnterCell(frm, 0, "KOSU", "1")
@@ -174,15 +161,12 @@ Public Class LineTests
             EnterCell(frm, 0, "WARIBIKI", "13")      '値引 1234 × 13% = 160.42
             Assert.Equal(1073D, CDec(frm.mrsMeisai(0, "URKIN").Value))
             Assert.Empty(Messages)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 小計値引は対象額を超えると断り対象額までは合計から引く()
-        Dim frm = OpenThreeLines()
-        Try
+        Using frm = OpenThreeLines()
             Assert.Equal("2100", frm.lbl小計値引対象額.Text)
             Dim e As New CancelEventArgs
             frm.txt小計値引.Text = "2,101"
@@ -195,23 +179,18 @@ Public Class LineTests
             CallPrivate(frm, "txt小計値引_LostFocus", frm.txt小計値引, EventArgs.Empty)
             Assert.False(e.Cancel)
             Assert.Equal("194", frm.lblTotal.Text)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 最大行数を超える行へは入れない()
-        Dim frm = OpenLines("UPDATE systm SET maxgyo = 1;")
-        Try
+        Using frm = OpenLines("UPDATE systm SET maxgyo = 1;")
             EnterCell(frm, 0, "JAN", "4901234567894")
             frm.mrsMeisai.CurrentCellPosition = New CellPosition(1, "JAN")
             Pump()
             Assert.Equal({"登録は最大 1行までです。  追加出来ません。"}, Messages)
             Assert.Equal(0, frm.mrsMeisai.CurrentRow.Index)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
 End Class

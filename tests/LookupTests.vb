@@ -33,8 +33,7 @@ Public Class LookupTests
 
     <Fact>
     Public Sub 顧客でHomeを押すとマスタ検索で選んだ顧客の番号と名前が出る()
-        Dim frm = HeaderTests.OpenWithHeader()
-        Try
+        Using frm = HeaderTests.OpenWithHeader()
             Sql("INSERT INTO kmf (kaisya, cd, ccd, nm) VALUES (1, 1002, 1002, '佐藤商店');")
             Answer = Sub(f) PickRow(CType(f, FrmMs_Get.mFrmMs_Get).dgvList, CType(f, FrmMs_Get.mFrmMs_Get).btnOK, "1002")
             frm.txt顧客.Focus()
@@ -42,15 +41,12 @@ Public Class LookupTests
             Pump()
             Assert.Equal("1002", frm.txt顧客.Text)
             Assert.Equal("佐藤商店", frm.lbl顧客NM.Text)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub JANの商品検索と日付のカレンダーはHomeで選んだ値を入れる()
-        Dim frm = LineTests.OpenLines()
-        Try
+        Using frm = LineTests.OpenLines()
             Answer = Sub(f)
                          Dim objSel = CType(f, frmSYOHN_SELECT.mFrmSYOHN_SELECT)
                          objSel.txtName.Text = "煎茶"
@@ -68,29 +64,23 @@ Public Class LookupTests
             Pump()
             Assert.Equal("2026/12/24", frm.txtDDate.Text)
             Assert.Empty(Messages)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub JANでプラスを押すと一致が1件のEOSコードはJANになる()
-        Dim frm = LineTests.OpenLines()
-        Try
+        Using frm = LineTests.OpenLines()
             Sql("UPDATE syohn SET eoscd = 123 WHERE cd = 4901234567894;")
             KeyInCell(frm, "JAN", "123", Keys.Add)
             Assert.Equal(4901234567894D, CDec(frm.mrsMeisai(0, "JAN").Value))
             Assert.Equal("湯呑", frm.mrsMeisai(0, "JAN_NM").Value)
             Assert.Empty(Messages)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub EOSコードが複数なら選択画面で選び無ければ知らせる()
-        Dim frm = LineTests.OpenLines()
-        Try
+        Using frm = LineTests.OpenLines()
             Sql("UPDATE syohn SET eoscd = 555;")
             KeyInCell(frm, "JAN", "999", Keys.Add)
             Assert.Equal({"このＥＯＳコードはありません"}, Messages)
@@ -98,9 +88,7 @@ Public Class LookupTests
             KeyInCell(frm, "JAN", "555", Keys.Add)
             Assert.Equal(4901234567894D, CDec(frm.mrsMeisai(0, "JAN").Value))
             Assert.Equal("湯呑", frm.mrsMeisai(0, "JAN_NM").Value)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     ''' <summary>Shift+F1 で担当者 8（パスワード 1234）を選び、パスワードを答える（2度目の検索は取消）</summary>
@@ -125,28 +113,21 @@ Public Class LookupTests
 
     <Fact>
     Public Sub ShiftF1で正しいパスワードなら担当者が替わり違えば替わらない()
-        Dim frm = ChangeClerk("1234")
-        Try
+        Using frm = ChangeClerk("1234")
             Assert.Equal({"8", "店長 次郎"}, {frm.CntHP.mcntHP_NAME(8), frm.CntHP.mcntHP_NAME(9)})
             Assert.Equal(8L, glngIni担当者)
             Assert.Empty(Messages)
-        Finally
-            frm.Dispose()
-        End Try
-        frm = ChangeClerk("1111")
-        Try
+        End Using
+        Using frm = ChangeClerk("1111")
             Assert.Equal({"パスワードが違います。担当者入力できません"}, Messages)
             Assert.Equal("売場 一郎", frm.CntHP.mcntHP_NAME(9))
             Assert.Equal(7L, glngIni担当者)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub ShiftF7とShiftF8で商品と顧客の売上履歴が出る()
-        Dim frm = LineTests.OpenLines()
-        Try
+        Using frm = LineTests.OpenLines()
             Sql("INSERT INTO urtzm (kaisya, tenpo, kubn, kyaku, ccd, ddate, denp, gyo, jan, kosu, urkin, urkei) VALUES " &
                 "(1, 1, 1, 1001, 1001, 20261101, 1, 1, 4901234567894, 2, 300, 600), (1, 1, 1, 1001, 1001, 20261102, 2, 1, 4901234567894, 1, 300, 300)," &
                 "(1, 1, 1, 1001, 1001, 20261102, 2, 2, 4901234567801, 1, 800, 800), (1, 1, 1, 0, 0, 20261103, 3, 1, 4901234567801, 1, 900, 900);")
@@ -163,15 +144,12 @@ Public Class LookupTests
             ShiftF(frm, 8)
             '商品 4901234567894 の伝票 2・1、顧客 1001 の伝票 2（2行）・1（新しい順）
             Assert.Equal({"mFrm商品売上履歴:2,1", "mFrm顧客売上履歴:2,2,1"}, lstRows)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub ShiftF9の商品緊急登録で新しいJANが入り数量へ進む()
-        Dim frm = LineTests.OpenLines()
-        Try
+        Using frm = LineTests.OpenLines()
             Answer = Sub(f)
                          Dim objReg = CType(f, Frm商品緊急登録.Frm商品緊急登録)
                          objReg.txtNM.Text = "緊急品"
@@ -187,9 +165,7 @@ Public Class LookupTests
             Assert.Equal(2000000000015L, CLng(Scalar("SELECT cd FROM syohn WHERE nm = '緊急品' AND bumon = 10 AND ukin = 500")))
             Assert.Equal(2000000000015D, CDec(frm.mrsMeisai(0, "JAN").Value))
             Assert.Equal("KOSU", frm.mrsMeisai.CurrentCell.Name)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
 End Class

@@ -44,8 +44,7 @@ Public Class OrderTests
 
     <Fact>
     Public Sub 新規のF11は受注を選び未完了の行を残数で読む()
-        Dim frm = OpenWithOrder()
-        Try
+        Using frm = OpenWithOrder()
             PressF11(frm)
             Assert.Equal("50", frm.txt受注SEQ.Text)
             Assert.Equal(3, frm.mrsMeisai.RowCount)
@@ -54,15 +53,12 @@ Public Class OrderTests
             Assert.Equal("1001", frm.txt顧客.Text)
             Assert.False(frm.txt受注SEQ.Enabled)
             Assert.Empty(Messages)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 変更のF11は伝票を選びキーを入れて読む()
-        Dim frm = HeaderTests.OpenWithHeader()
-        Try
+        Using frm = HeaderTests.OpenWithHeader()
             Sql("INSERT INTO bumon (kaisya, cd, nm, genkaritu, taxno1) VALUES (1, 10, '雑貨', 60, 1);" &
                 "INSERT INTO urtzt (kaisya, s_date, tenpo, regno, kubn, kyaku, ccd, ddate, denp, gyo, dkubn, data2, data3, data10) VALUES (1, 20261214, 1, 905, 1, 1001, 1001, 20261214, 3, 1, 0, 2, 2200, 200);" &
                 "INSERT INTO urtzm (kaisya, s_date, tenpo, regno, kubn, kyaku, ccd, ddate, denp, gyo, bgyo, mkubn, bumon, kosu, urkin, urkei, taxno, taxrate) VALUES (1, 20261214, 1, 905, 1, 1001, 1001, 20261214, 3, 1, 0, 1, 10, 2, 1000, 2000, 1, 10);")
@@ -75,15 +71,12 @@ Public Class OrderTests
             Assert.Equal("2,200", frm.lblTotal.Text)
             Assert.False(frm.txtDenp.Enabled)
             Assert.Empty(Messages)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 予約番号のEnterは一件なら読み無いか複数なら断る()
-        Dim frm = OpenWithOrder()
-        Try
+        Using frm = OpenWithOrder()
             frm.txt受注SEQ.Text = "77"
             PressEnter(frm, "txt受注SEQ_KeyDown", frm.txt受注SEQ)
             Sql("INSERT INTO jytzm (kaisya, s_date, tenpo, seq, gyo, kyaku, kosu) VALUES (1, 20261202, 2, 50, 1, 1001, 1);")
@@ -96,29 +89,23 @@ Public Class OrderTests
             Assert.Equal(3, frm.mrsMeisai.RowCount)
             Assert.Equal(6D, CDec(frm.mrsMeisai(0, "KOSU").Value))
             Assert.Equal(2, Messages.Count)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 受注からF12で登録すると納品数が入り納め切った行は完了する()
-        Dim frm = RegisterFromOrder()
-        Try
+        Using frm = RegisterFromOrder()
             Assert.Equal("10,3,2", Jytzm("dekosu"))
             Assert.Equal("20261215,20261210,0", Jytzm("udate"))
             Assert.Equal("1,0,1", Jytzm("sonota1"))
             Assert.Equal(2L, CLng(Scalar("SELECT COUNT(*) FROM urtzm WHERE denp = 1 AND jytzm_seq = 50")))
             Assert.Equal(0, frm.mrsMeisai.RowCount)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub F8で伝票を削除すると受注の納品数を戻し完了を解く()
-        Dim frm = RegisterFromOrder()
-        Try
+        Using frm = RegisterFromOrder()
             frm.CntFP.cntFkey_Down_Chk(8)
             Pump()
             frm.txt顧客.Text = "1001"
@@ -131,9 +118,7 @@ Public Class OrderTests
             Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM urtzt WHERE denp = 1")))
             Assert.Equal("4,3,0", Jytzm("dekosu"))
             Assert.Equal("0,20261210,0", Jytzm("udate"))
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
 End Class

@@ -50,38 +50,31 @@ Public Class PersistTests
 
     <Fact>
     Public Sub F12で伝票を税率別行と入金行と共に登録し画面を空ける()
-        Dim frm = LineTests.OpenThreeLines()
-        Try
+        Using frm = LineTests.OpenThreeLines()
             Key(frm, 12)
             Assert.Equal("0:2294 1:2294 101:10/130 101:8/64", TRows())
             Assert.Equal("4901234567894:1:300 4901234567801:1:800 0:1:1000", Rows("jan || ':' || kosu || ':' || urkei", "urtzm"))
             Assert.Equal(0, frm.mrsMeisai.RowCount)
             Assert.Equal("", frm.txtDenp.Text)
             Assert.Empty(Messages)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub F5の会計はキャンセルなら画面に残しYesなら入金行なしで登録する()
-        Dim frm = LineTests.OpenThreeLines()
-        Try
+        Using frm = LineTests.OpenThreeLines()
             Key(frm, 5)
             Assert.Equal(4, frm.mrsMeisai.RowCount)
             Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM urtzt"))
             Checkout(frm)
             Assert.Equal("0:2294 101:10/130 101:8/64", TRows())
             Assert.Equal(0, frm.mrsMeisai.RowCount)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub F7で読んだ伝票の変更はF12でその場に書く()
-        Dim frm = LineTests.OpenThreeLines()
-        Try
+        Using frm = LineTests.OpenThreeLines()
             Key(frm, 12)
             LoadSlip(frm, 7)
             Assert.Equal(300D, CDec(frm.mrsMeisai(0, "URKIN").Value))
@@ -90,15 +83,12 @@ Public Class PersistTests
             Assert.Equal("0:2624 1:2624 101:10/160 101:8/64", TRows())
             Assert.Equal("4901234567894:2:600 4901234567801:1:800 0:1:1000", Rows("jan || ':' || kosu || ':' || urkei", "urtzm"))
             Assert.Empty(Messages)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub F7で顧客を変えると伝票を移し移し先に伝票があれば断る()
-        Dim frm = LineTests.OpenThreeLines()
-        Try
+        Using frm = LineTests.OpenThreeLines()
             Key(frm, 12)
             LoadSlip(frm, 7)
             Sql("INSERT INTO kmf (kaisya, cd, ccd, nm) VALUES (1, 1002, 1002, '佐藤商店');" & SLIP1.Replace("1001", "1002"))
@@ -111,15 +101,12 @@ Public Class PersistTests
             Key(frm, 12)
             Assert.Equal("1002:3", Scalar(strKyaku & "urtzm"))
             Assert.Equal("1002:4", Scalar(strKyaku & "urtzt"))
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub F8で読んだ伝票は編集できずF12で消える()
-        Dim frm = LineTests.OpenThreeLines()
-        Try
+        Using frm = LineTests.OpenThreeLines()
             Key(frm, 12)
             LoadSlip(frm, 8)
             Assert.True(frm.mrsMeisai.ReadOnly)
@@ -127,15 +114,12 @@ Public Class PersistTests
             Key(frm, 12)
             Assert.Equal(0L, Scalar("SELECT (SELECT COUNT(*) FROM urtzt) + (SELECT COUNT(*) FROM urtzm)"))
             Assert.Equal(0, frm.mrsMeisai.RowCount)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub F3で入力途中の伝票を消し最初の項目へ戻る()
-        Dim frm = LineTests.OpenLines()
-        Try
+        Using frm = LineTests.OpenLines()
             LineTests.EnterCell(frm, 0, "JAN", "4901234567894")
             Assert.Equal("300", frm.lblTURkei.Text)
             Key(frm, 3)
@@ -143,45 +127,36 @@ Public Class PersistTests
             Assert.Equal("0", frm.lblTURkei.Text)
             Assert.True(frm.txtTenpo.Enabled)
             Assert.Same(frm.cboKUBUN, frm.ActiveControl)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 既にある伝票はF12でもF5でも登録しない()
-        Dim frm = LineTests.OpenThreeLines()
-        Try
+        Using frm = LineTests.OpenThreeLines()
             Sql(SLIP1)
             Key(frm, 12)
             Key(frm, 5)
             Assert.Equal({"既にこの伝票はあります。 新規登録処理を中止します。", "既にこの伝票はあります。 新規登録処理を中止します。"}, Messages)
             Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM urtzm"))
             Assert.Equal(4, frm.mrsMeisai.RowCount)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 登録前の確認にいいえと答えると書かない()
-        Dim frm = LineTests.OpenThreeLines()
-        Try
+        Using frm = LineTests.OpenThreeLines()
             Settings("jikko_chk = 1")
             MessageAnswer = DialogResult.No
             Key(frm, 12)
             Assert.Equal({"　新規登録処理　を実行してもいよろしいですか？　"}, Messages)
             Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM urtzt"))
             Assert.Equal(4, frm.mrsMeisai.RowCount)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 変更と削除は伝票パスワードが合う時だけ始める()
-        Dim frm = HeaderTests.OpenWithHeader()
-        Try
+        Using frm = HeaderTests.OpenWithHeader()
             Settings("henko_pass = 1, sakujo_pass = 1, denppass = 1234")
             Dim strPass As String = "1"
             Answer = Sub(f)
@@ -195,15 +170,12 @@ Public Class PersistTests
             strPass = "1234"
             Key(frm, 8)
             Assert.Equal("削除", frm.lbl処理区分.Text)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub セット商品はバラ行を書き売上を構成品の売価で按分し端数を大きい方へ寄せる()
-        Dim frm = LineTests.OpenLines()
-        Try
+        Using frm = LineTests.OpenLines()
             Sql("INSERT INTO syohn (kaisya, tenpo, cd, nm, bumon, setkub, ukin, ukins) VALUES (1, 0, 4901234567900, '茶器セット', 10, 1, 1000, 1100);" &
                 "INSERT INTO setmf (kaisya, cd, gyo, jan, kosu, ukin, ukins) VALUES (1, 4901234567900, 1, 4901234567894, 2, 350, 385), (1, 4901234567900, 2, 4901234567801, 1, 500, 550);")
             LineTests.EnterCell(frm, 0, "JAN", "4901234567900")
@@ -212,30 +184,24 @@ Public Class PersistTests
             '構成品 700・500 と売上 1000 の差 200 を 116・83 に按分、端数 1 は大きい方へ（税込 1320 と 1100 も同じ）
             Assert.Equal("0:4901234567900:1:1000:1100 1:4901234567894:2:583:641 2:4901234567801:1:417:459",
                          Rows("bgyo || ':' || jan || ':' || kosu || ':' || urkei || ':' || urkeis", "urtzm"))
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 小計値引は売上で按分し端数を最大の按分の行に寄せる()
-        Dim frm = LineTests.OpenThreeLines()
-        Try
+        Using frm = LineTests.OpenThreeLines()
             Checkout(frm, "20")
             '20 × 300・800・1000 / 2100 ＝ 3・8・10（計 21）、差 -1 は 10 の行へ
             Assert.Equal("3:297 8:792 9:991", Rows("skeianbn || ':' || urkei", "urtzm"))
             '税 10%：1288 → 129、8%：792 → 63、合計 2100 + 192 - 20
             Assert.Equal("0:2272 101:10/129 101:8/63", TRows())
             Assert.Equal(-20D, Scalar("SELECT data6 FROM urtzt WHERE dkubn = 0"))
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 行ごとの税の端数を税率の税に合うよう最大の行で直す()
-        Dim frm = LineTests.OpenLines()
-        Try
+        Using frm = LineTests.OpenLines()
             For r = 0 To 1
                 LineTests.EnterCell(frm, r, "JAN", "0")
                 LineTests.EnterCell(frm, r, "BUMON", "10")
@@ -246,15 +212,12 @@ Public Class PersistTests
             '四捨五入で行は 116 + 116（税 22）、税率では 210 → 21
             Assert.Equal("0:231 1:231 101:10/21", TRows())
             Assert.Equal("115 116", CStr(Scalar("SELECT string_agg(urkeis::text, ' ' ORDER BY urkeis) FROM urtzm")))
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 設定があれば売掛残と顧客SUBの売上個数を登録と変更で直す()
-        Dim frm = LineTests.OpenThreeLines()
-        Try
+        Using frm = LineTests.OpenThreeLines()
             Settings("kmf_urizan = 1, kmfsub = 1")
             Checkout(frm)
             Assert.Equal(2294D, Scalar("SELECT urizan FROM kmf"))
@@ -265,9 +228,7 @@ Public Class PersistTests
             Assert.Equal(2954D, Scalar("SELECT urizan FROM kmf"))
             Assert.Equal("4901234567801:1 4901234567894:3", Scalar("SELECT string_agg(jan || ':' || value1, ' ' ORDER BY jan) FROM kmfsub"))
             Assert.Empty(Messages)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
 End Class

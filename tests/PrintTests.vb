@@ -59,8 +59,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub 新規でF9を押すと未印刷の伝票を3部ずつ出し印刷すると対象から外れる()
-        Dim frm = OpenForPrint()
-        Try
+        Using frm = OpenForPrint()
             AddSlip(1, Today, 1, blnTwoRates:=True)
             AddSlip(2, Today, 1)
             AddSlip(3, Today, 1, intTerm:=6)        '他の端末
@@ -76,29 +75,23 @@ Public Class PrintTests
             Assert.Equal("東京都千代田区1-1", rows(0)("KMF_ADDR"))
             Assert.Equal(3, gdtbPrint.Select("DENP = 2").Length)
             Assert.Equal("1:0,2:0,3:1", Flags())
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 印刷済みと1か月より前の伝票だけならF9は印刷する伝票はないと言う()
-        Dim frm = OpenForPrint()
-        Try
+        Using frm = OpenForPrint()
             AddSlip(1, Today, 0)
             AddSlip(2, Today.AddMonths(-1).AddDays(-1), 1)
             Assert.Equal(-1, PressF9(frm))
             Assert.Contains("印刷する伝票はありません。", Messages)
             Assert.Equal("1:0,2:1", Flags())
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 変更でF9を押すと表示中の伝票だけを印刷し印刷対象は変えない()
-        Dim frm = OpenForPrint()
-        Try
+        Using frm = OpenForPrint()
             AddSlip(4, Today, 0, blnTwoRates:=True)
             AddSlip(5, Today, 1)
             frm.CntFP.cntFkey_Down_Chk(7)
@@ -111,15 +104,12 @@ Public Class PrintTests
             Assert.Equal(3, PressF9(frm))
             Assert.All(gdtbPrint.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(4D, CDec(r("DENP"))))
             Assert.Equal("4:0,5:1", Flags())
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub ShiftF3で答えがYesなら12か月以内の伝票を印刷対象から外す()
-        Dim frm = OpenForPrint()
-        Try
+        Using frm = OpenForPrint()
             AddSlip(1, Today.AddMonths(-12), 1)
             AddSlip(2, Today.AddMonths(-12).AddDays(-1), 1)
             MessageAnswer = DialogResult.Yes
@@ -127,15 +117,12 @@ Public Class PrintTests
             Pump()
             Assert.Contains("印刷対象外に変更します", Messages.Single())
             Assert.Equal("1:0,2:1", Flags())
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub 印刷モード10で印刷ありならF12の登録で3部をプリンターへ出す()
-        Dim frm = HeaderTests.OpenWithHeader(intPrintMode:=10)
-        Try
+        Using frm = HeaderTests.OpenWithHeader(intPrintMode:=10)
             Sql("INSERT INTO bumon (kaisya, cd, nm, genkaritu, taxno1) VALUES (1, 10, '雑貨', 60, 1);")
             If Directory.Exists(PrinterDir) Then Directory.Delete(PrinterDir, True)
             PressEnter(frm, "txtDenp_KeyDown", frm.txtDenp)
@@ -149,9 +136,7 @@ Public Class PrintTests
             Assert.Equal(3, PrintedPages())
             Assert.Equal("1:0", Flags())
             Assert.Equal(3, gdtbPrint.Select("DENP = 1 AND GYO = 1").Length)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
 End Class

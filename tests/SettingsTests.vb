@@ -59,8 +59,7 @@ Public Class SettingsTests
         NewDatabase()
         WriteSettings()
         SetCommon("Xml処理店舗", "2")
-        Dim frm = OpenForm()
-        Try
+        Using frm = OpenForm()
             Assert.Equal("2", frm.txtTenpo.Text)
             Assert.Equal("支店", frm.lblTenpoNM.Text)
             Assert.False(frm.txtTenpo.Enabled)
@@ -69,15 +68,12 @@ Public Class SettingsTests
             Pump()
             Assert.False(frm.txtTenpo.Enabled)
             Assert.Equal("2", frm.txtTenpo.Text)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub F3で入力途中の伝票を消して最初の項目へ戻る()
-        Dim frm = LineTests.OpenLines()
-        Try
+        Using frm = LineTests.OpenLines()
             LineTests.EnterCell(frm, 0, "JAN", "4901234567894")
             LineTests.EnterCell(frm, 0, "KOSU", "2")
             Assert.Equal("600", frm.lblTURkei.Text)
@@ -90,17 +86,14 @@ Public Class SettingsTests
             Assert.True(frm.txtTenpo.Enabled)
             Assert.True(frm.cboKUBUN.Enabled)
             Assert.Same(frm.cboKUBUN, frm.ActiveControl)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub F6で変更モードから新規モードに戻る()
         NewDatabase()
         WriteSettings()
-        Dim frm = OpenForm()
-        Try
+        Using frm = OpenForm()
             frm.CntFP.cntFkey_Down_Chk(7)
             Pump()
             Assert.Equal(gstr変更処理, frm.lbl処理区分.Text)
@@ -114,17 +107,14 @@ Public Class SettingsTests
             Assert.Equal("905", frm.txtRegi.Text)
             Assert.False(frm.txtRegi.Enabled)
             Assert.Equal("", frm.txtDenp.Text)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub ShiftF5の設定で隠した項目と名前とプリンタが保存され画面に出る()
         NewDatabase()
         WriteSettings()
-        Dim frm = OpenForm()
-        Try
+        Using frm = OpenForm()
             Answer = Sub(f)
                          Dim frmX = DirectCast(f, frmH0501YS_設定)
                          frmX.dgv項目.Rows(7).Cells("intLevel").Value = "0"        '備考を隠す
@@ -143,17 +133,12 @@ Public Class SettingsTests
             Assert.False(frm.txtBiko.Visible)
             Assert.False(frm.lblBiko.Visible)
             Assert.True(frm.txt顧客.Visible)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
         '再起動しても残る
-        frm = OpenForm()
-        Try
+        Using frm = OpenForm()
             Assert.Equal("得意先", frm.lbl顧客CCD.Text)
             Assert.False(frm.txtBiko.Visible)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -161,8 +146,7 @@ Public Class SettingsTests
         NewDatabase()
         Sql("INSERT INTO tanto (kaisya, cd, nm, kengen) VALUES (1, 8, '売場 二郎', 3);")
         WriteSettings()
-        Dim frm = OpenForm()
-        Try
+        Using frm = OpenForm()
             Answer = Sub(f) PickTanto(f, 8)
             frm.CntFP.cntFkey_Down_Chk(13)      'Shift+F1 担当者変更
             Pump()
@@ -175,9 +159,7 @@ Public Class SettingsTests
             Assert.Contains("<Xml担当Level>3</Xml担当Level>", strXml)
             Assert.Contains("<XmlDataSource>127.0.0.1:5432/" & DBNAME & "</XmlDataSource>", strXml)
             Assert.Equal(ConnectionState.Closed, gobjCommDB.mcnnMate.State)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
 End Class

@@ -8,8 +8,7 @@ Public Class StartTests
     Public Sub 起動するとヘッダーに店舗と担当者の名前が出てコンボが埋まる()
         NewDatabase()
         WriteSettings()
-        Dim frm = OpenForm()
-        Try
+        Using frm = OpenForm()
             Assert.Equal("売場 一郎", frm.CntHP.mcntHP_NAME(9))
             Assert.Equal("1", frm.txtTenpo.Text)
             Assert.Equal("本店", frm.lblTenpoNM.Text)
@@ -17,9 +16,7 @@ Public Class StartTests
             Assert.Equal(1, frm.cboTanto.Items.Count)
             Assert.Equal(2, frm.cbo客層.Items.Count)
             Assert.Equal("905", frm.txtRegi.Text)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
 End Class
