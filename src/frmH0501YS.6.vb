@@ -460,7 +460,9 @@ Partial Public Class frmH0501YS
         ' the same order as the table rows.
         txtTenpo.Text = gdtbTENPO.Rows(cboTenpo.SelectedIndex).Item("CD").ToString
         lblTenpoNM.Text = gdtbTENPO.Rows(cboTenpo.SelectedIndex).Item("NM").ToString
-        SelectNextControl(CType(txtTenpo, Control), True, True, True, True)
+        ' While the list is open DropDownClosed moves the focus; moving it here first makes Mono
+        ' close the list twice, so the width is taken back twice and the combo vanishes.
+        If Not cboTenpo.DroppedDown Then SelectNextControl(CType(txtTenpo, Control), True, True, True, True)
     End Sub
 
     Private Sub cbo客層_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo客層.DropDown
@@ -475,7 +477,7 @@ Partial Public Class frmH0501YS
         ' table order.
         txt客層.Text = gdtbKYAKUSOU.Rows(cbo客層.SelectedIndex).Item("CD").ToString
         lbl客層NM.Text = gdtbKYAKUSOU.Rows(cbo客層.SelectedIndex).Item("NM").ToString
-        SelectNextControl(CType(txt客層, Control), True, True, True, True)
+        If Not cbo客層.DroppedDown Then SelectNextControl(CType(txt客層, Control), True, True, True, True)
     End Sub
 
     Private Sub cboTanto_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTanto.DropDown
@@ -490,7 +492,7 @@ Partial Public Class frmH0501YS
         ' table order.
         txtTanto.Text = gdtbTANTO.Rows(cboTanto.SelectedIndex).Item("CD").ToString
         lblTantoNM.Text = gdtbTANTO.Rows(cboTanto.SelectedIndex).Item("NM").ToString
-        SelectNextControl(CType(txtTanto, Control), True, True, True, True)
+        If Not cboTanto.DroppedDown Then SelectNextControl(CType(txtTanto, Control), True, True, True, True)
     End Sub
 
     Private Sub txtDDate_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDDate.DoubleClick

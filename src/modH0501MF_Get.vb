@@ -31,19 +31,19 @@ Public Module modH0501MF_Get
 
     ''' <summary>店舗一覧</summary>
     Public Sub subMF_Index_Get_Tenpo(ByVal cboData As ComboBox)
-        gdtbTENPO = fncGetMF_Table("SELECT CD, NM FROM TENPO WHERE KAISYA = :KAISYA ORDER BY CD")
+        gdtbTENPO = fncGetMF_Table("SELECT CD, NM FROM TENPO WHERE KAISYA = :KAISYA AND DELDATE = 0 ORDER BY CD")
         subSetCombo(cboData, gdtbTENPO)
     End Sub
 
     ''' <summary>担当者一覧</summary>
     Public Sub subMF_Index_Get_Tanto(ByVal cboData As ComboBox)
-        gdtbTANTO = fncGetMF_Table("SELECT CD, NM FROM TANTO WHERE KAISYA = :KAISYA ORDER BY CD")
+        gdtbTANTO = fncGetMF_Table("SELECT CD, NM FROM TANTO WHERE KAISYA = :KAISYA AND DELDATE = 0 ORDER BY CD")
         subSetCombo(cboData, gdtbTANTO)
     End Sub
 
     ''' <summary>部門一覧</summary>
     Public Sub subMF_Index_Get_Bumon()
-        gdtbBUMON = fncGetMF_Table("SELECT CD, NM FROM BUMON WHERE KAISYA = :KAISYA ORDER BY CD")
+        gdtbBUMON = fncGetMF_Table("SELECT CD, NM FROM BUMON WHERE KAISYA = :KAISYA AND DELDATE = 0 ORDER BY CD")
     End Sub
 
     ''' <summary>客層一覧（その他名称 20）</summary>
@@ -54,7 +54,7 @@ Public Module modH0501MF_Get
 
     ''' <summary>その他名称一覧</summary>
     Public Sub subMF_Index_Get_その他名(ByRef dtbData As DataTable, ByVal intMAIN As Integer)
-        dtbData = fncGetMF_Table("SELECT SUB AS CD, NM FROM SNAME WHERE KAISYA = :KAISYA AND MAIN = :MAIN ORDER BY SUB", intMAIN)
+        dtbData = fncGetMF_Table("SELECT SUB AS CD, NM FROM SNAME WHERE KAISYA = :KAISYA AND MAIN = :MAIN AND DELDATE = 0 ORDER BY SUB", intMAIN)
     End Sub
 
     ''' <summary>

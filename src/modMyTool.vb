@@ -68,6 +68,8 @@ Public Module modMyTool
         Dim frmCal As New Form
         Dim calDate As New MonthCalendar
         Dim datValue As Date
+        ' Mono は 10.5 ポイント未満の文字では曜日と日付を描かない
+        calDate.Font = New Font(calDate.Font.FontFamily, 11.0!)
         With frmCal
             .Text = "日付選択"
             .FormBorderStyle = FormBorderStyle.FixedDialog
@@ -80,7 +82,8 @@ Public Module modMyTool
             .ClientSize = calDate.Size
         End With
         calDate.MaxSelectionCount = 1
-        If Date.TryParse(txtBox.Text, datValue) Then calDate.SetDate(datValue)
+        ' 日付欄は入力中 yyyyMMdd、表示中 yyyy/MM/dd
+        If Date.TryParseExact(txtBox.Text, {"yyyyMMdd", "yyyy/MM/dd"}, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, datValue) Then calDate.SetDate(datValue)
         AddHandler calDate.DateSelected, Sub() frmCal.DialogResult = DialogResult.OK
         AddHandler frmCal.KeyDown, Sub(sender As Object, e As KeyEventArgs)
                                        If e.KeyCode = Keys.Enter Then frmCal.DialogResult = DialogResult.OK

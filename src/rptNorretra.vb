@@ -143,8 +143,8 @@ Public Class rptNorretra
             End If
             sub明細行(g, sngY, fncDec(dtr, "RNUM").ToString("0"), strName,
                      Format(fncDec(dtr, "KOSU"), "#,##0.##"),
-                     Format(fncDec(dtr, "URKIN_N"), "#,##0.##"),
-                     Format(fncDec(dtr, "URKEI_N"), "#,##0"),
+                     Format(If(fncDec(dtr, "SKEIANBN") = 0 OrElse fncDec(dtr, "KOSU") = 0, fncDec(dtr, "URKIN_N"), fnc按分前金額(dtr) / fncDec(dtr, "KOSU")), "#,##0.##"),
+                     Format(fnc按分前金額(dtr), "#,##0"),
                      fncDec(dtr, "TAXRATE").ToString("0.#") & "%")
             sngY += LINE_H
             g.DrawLine(mpenThin, 15, sngY, 195, sngY)
@@ -153,6 +153,11 @@ Public Class rptNorretra
         sngY = sngTop + LINE_H * LINE_MAX
         g.DrawRectangle(mpenLine, 15, sngTop, 180, sngY - sngTop)
         Return sngY
+    End Function
+
+    ''' <summary>明細の金額は小計値引の按分前（画面と同じ。値引は合計欄に出す）</summary>
+    Private Function fnc按分前金額(ByVal dtr As DataRow) As Decimal
+        Return fncDec(dtr, "URKEI_N") + fncDec(dtr, "SKEIANBN")
     End Function
 
     Private Sub sub明細行(ByVal g As Graphics, ByVal sngY As Single, ByVal strNo As String, ByVal strName As String,
@@ -176,7 +181,7 @@ Public Class rptNorretra
         Dim sngR As Single = sngT
 
         For Each dtrLine As DataRow In lstRows
-            dec売上計 += fncDec(dtrLine, "URKEI_N")
+            dec売上計 += fnc按分前金額(dtrLine)
         Next
 
         '合計（右）: 合計 = 売上計 + 消費税 + 値引（値引は負で保持）

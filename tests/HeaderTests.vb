@@ -40,4 +40,17 @@ Public Class HeaderTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub 削除された担当者は一覧に出ずヘッダーの確認で断る()
+        Using frm = OpenWithHeader()
+            Sql("INSERT INTO tanto (kaisya, cd, nm, deldate) VALUES (1, 4, '退職 四郎', 20260101);")
+            subMF_Index_Get_Tanto(frm.cboTanto)
+            Assert.Equal({"7:売場 一郎"}, frm.cboTanto.Items.Cast(Of String))
+            frm.txtTanto.Text = "4"
+            PressEnter(frm, "txtDenp_KeyDown", frm.txtDenp)
+            Assert.Equal(0, frm.mrsMeisai.RowCount)
+            Assert.Contains("担当者番号の登録がありません", Messages)
+        End Using
+    End Sub
+
 End Class

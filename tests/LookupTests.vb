@@ -45,7 +45,7 @@ Public Class LookupTests
     End Sub
 
     <Fact>
-    Public Sub JANの商品検索と日付のカレンダーはHomeで選んだ値を入れる()
+    Public Sub JANの商品検索と日付のカレンダーはHomeで欄の値から開き選んだ値を入れる()
         Using frm = LineTests.OpenLines()
             Answer = Sub(f)
                          Dim objSel = CType(f, frmSYOHN_SELECT.mFrmSYOHN_SELECT)
@@ -56,12 +56,17 @@ Public Class LookupTests
             KeyInCell(frm, "JAN", "", Keys.Home)
             Assert.Equal(4901234567801D, CDec(frm.mrsMeisai(0, "JAN").Value))
             Assert.Equal("煎茶", frm.mrsMeisai(0, "JAN_NM").Value)
+            Dim datOpened As Date
             Answer = Sub(f)
-                         f.Controls.OfType(Of MonthCalendar).First().SetDate(#2026/12/24#)
+                         Dim calDate = f.Controls.OfType(Of MonthCalendar).First()
+                         datOpened = calDate.SelectionStart
+                         calDate.SetDate(#2026/12/24#)
                          f.DialogResult = DialogResult.OK
                      End Sub
+            frm.txtDDate.Text = "20261201"      '入力中の形
             CallPrivate(frm, "txtDDate_KeyDown", frm.txtDDate, New KeyEventArgs(Keys.Home))
             Pump()
+            Assert.Equal(#2026/12/1#, datOpened)
             Assert.Equal("2026/12/24", frm.txtDDate.Text)
             Assert.Empty(Messages)
         End Using
@@ -137,19 +142,23 @@ Public Class LookupTests
             Dim lstRows As New List(Of String)
             Answer = Sub(f)
                          Dim dgv = f.Controls.OfType(Of DataGridView).First()
-                         lstRows.Add(f.GetType().Name & ":" & String.Join(",", dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(2).Value))))
+                         lstRows.Add(f.GetType().Name & ":" & dgv.Columns.Count & ":" & String.Join(",", dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(2).Value))))
                          f.DialogResult = DialogResult.Cancel
                      End Sub
             ShiftF(frm, 7)
             ShiftF(frm, 8)
-            '商品 4901234567894 の伝票 2・1、顧客 1001 の伝票 2（2行）・1（新しい順）
-            Assert.Equal({"mFrm商品売上履歴:2,1", "mFrm顧客売上履歴:2,2,1"}, lstRows)
+            frm.txt顧客.Text = "9999"       'マスタにない顧客
+            ShiftF(frm, 8)
+            '商品 4901234567894 の伝票 2・1、顧客 1001 の伝票 2（2行）・1（新しい順）、9999 は空
+            Assert.Equal({"mFrm商品売上履歴:9:2,1", "mFrm顧客売上履歴:9:2,2,1", "mFrm顧客売上履歴:9:"}, lstRows)
+            Assert.Empty(Messages)
         End Using
     End Sub
 
     <Fact>
     Public Sub ShiftF9の商品緊急登録で新しいJANが入り数量へ進む()
         Using frm = LineTests.OpenLines()
+            Sql("UPDATE bumon SET taxno2 = 2 WHERE cd = 10;")
             Answer = Sub(f)
                          Dim objReg = CType(f, Frm商品緊急登録.Frm商品緊急登録)
                          objReg.txtNM.Text = "緊急品"
@@ -162,7 +171,8 @@ Public Class LookupTests
             Pump()
             ShiftF(frm, 9)
             '先頭 20 の次の番号 200000000001 とチェックデジット 5
-            Assert.Equal(2000000000015L, CLng(Scalar("SELECT cd FROM syohn WHERE nm = '緊急品' AND bumon = 10 AND ukin = 500")))
+            '税込は部門の税番号 1（10%）、税率切替時は税番号 2（8%）で
+            Assert.Equal("2000000000015:550:500:540", Scalar("SELECT cd || ':' || ukins || ':' || ukin_k2 || ':' || ukins_k2 FROM syohn WHERE nm = '緊急品' AND bumon = 10 AND ukin = 500"))
             Assert.Equal(2000000000015D, CDec(frm.mrsMeisai(0, "JAN").Value))
             Assert.Equal("KOSU", frm.mrsMeisai.CurrentCell.Name)
         End Using

@@ -27,7 +27,7 @@ Public Class PersistTests
     End Sub
 
     ''' <summary>F5 の会計画面で（小計値引を入れて）会計を押す</summary>
-    Private Shared Sub Checkout(ByVal frm As frmH0501YS, Optional ByVal strNebiki As String = Nothing)
+    Friend Shared Sub Checkout(ByVal frm As frmH0501YS, Optional ByVal strNebiki As String = Nothing)
         Answer = Sub(f)
                      Dim w = DirectCast(f, frmH0501YS_会計)
                      If strNebiki IsNot Nothing Then w.txt小計値引.Text = strNebiki

@@ -79,6 +79,19 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub 小計値引の伝票は明細と売上計を按分前で印字し売上計と値引と消費税で合計になる()
+        Using frm = LineTests.OpenThreeLines()
+            PersistTests.Checkout(frm, "20")
+            Sql("UPDATE urtzt SET data13 = 1 WHERE dkubn = 0")
+            Assert.Equal(3, PressF9(frm))
+            Dim rows = gdtbPrint.Select("DENP_TYPE = 0")
+            Dim dec売上計 = rows.Sum(Function(r) CDec(CallPrivate(New rptNorretra, "fnc按分前金額", r)))
+            Assert.Equal(2100D, dec売上計)
+            Assert.Equal(CDec(rows(0)("TURIAGE")), dec売上計 + CDec(rows(0)("S_NEBK")) + CDec(rows(0)("TAX")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub 印刷済みと1か月より前の伝票だけならF9は印刷する伝票はないと言う()
         Using frm = OpenForPrint()
             AddSlip(1, Today, 0)

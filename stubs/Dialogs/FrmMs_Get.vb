@@ -83,7 +83,7 @@ Namespace FrmMs_Get
             Select Case mintInMaster
                 Case 3 : strSQL = "SELECT CD, NM FROM TENPO WHERE KAISYA = :KAISYA"
                 Case 5 : strSQL = "SELECT CD, NM FROM BUMON WHERE KAISYA = :KAISYA"
-                Case 13 : strSQL = "SELECT SUB AS CD, NM FROM SNAME WHERE KAISYA = :KAISYA AND MAIN = " & mintInMasterSub
+                Case 13 : strSQL = "SELECT SUB AS CD, NM FROM SNAME WHERE KAISYA = :KAISYA AND MAIN = :MAIN"
                 Case 14 : strSQL = "SELECT CD, NM FROM TANTO WHERE KAISYA = :KAISYA"
                 Case 22 : strSQL = "SELECT CCD AS CD, NM FROM KMF WHERE KAISYA = :KAISYA"
                 Case Else
@@ -98,9 +98,9 @@ Namespace FrmMs_Get
 
             Try
                 If txtCond1 Is Nothing Then
-                    subSetList(dgvList, fncGetTable(mcnnDefault, strSQL, "KAISYA", mintInKaisya), "コード", "名称")
+                    subSetList(dgvList, fncGetTable(mcnnDefault, strSQL, "KAISYA", mintInKaisya, "MAIN", mintInMasterSub), "コード", "名称")
                 Else
-                    subSetList(dgvList, fncGetTable(mcnnDefault, strSQL, "KAISYA", mintInKaisya _
+                    subSetList(dgvList, fncGetTable(mcnnDefault, strSQL, "KAISYA", mintInKaisya, "MAIN", mintInMasterSub _
                                                     , "FROM1", fncToLng(txtCond1(0).Text), "TO1", fncToLng(txtCond1(1).Text)), "コード", "名称")
                 End If
             Catch ex As Exception

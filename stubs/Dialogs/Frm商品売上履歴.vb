@@ -33,16 +33,16 @@ Namespace Frm商品売上履歴
             Dim strSQL As String
             Dim intKaisya As Integer = CInt(Val(CommDB.Xml初期設定.Xml会社))
             Try
-                strSQL = "SELECT " & fncSyohnNmSQL(":KAISYA", ":JAN", intMyTenpo.ToString, intSyohnTenpoLock) & " AS NM FROM DUAL"
-                Me.Text = "商品売上履歴  " & lngJAN & " " & CStr(fncGetTable(CommDB.mcnnMate, strSQL, "KAISYA", intKaisya, "JAN", lngJAN).Rows(0)(0))
+                strSQL = "SELECT " & fncSyohnNmSQL(":KAISYA", ":JAN", ":TENPO", intSyohnTenpoLock) & " AS NM FROM DUAL"
+                Me.Text = "商品売上履歴  " & lngJAN & " " & fncGetTable(CommDB.mcnnMate, strSQL, "KAISYA", intKaisya, "JAN", lngJAN, "TENPO", intMyTenpo).Rows(0)(0).ToString
 
                 strSQL = "SELECT A.DDATE, A.TENPO, A.DENP, CASE A.KUBN WHEN 1 THEN '売上' ELSE '返品' END AS KUBN_NM" &
                          ", A.CCD, K.NM AS KMF_NM, A.KOSU, A.URKIN, A.URKEI" &
                          " FROM URTZM A LEFT JOIN KMF K ON K.KAISYA = A.KAISYA AND K.CD = A.KYAKU" &
                          " WHERE A.KAISYA = :KAISYA AND A.JAN = :JAN AND A.BGYO = 0 AND A.DELDATE = 0"
-                If intSyoriTenpo <> 99999 Then strSQL &= " AND A.TENPO = " & intMyTenpo
+                If intSyoriTenpo <> 99999 Then strSQL &= " AND A.TENPO = :TENPO"
                 strSQL &= " ORDER BY A.DDATE DESC, A.DENP DESC, A.GYO"
-                subSetList(dgvList, fncGetTable(CommDB.mcnnMate, strSQL, "KAISYA", intKaisya, "JAN", lngJAN) _
+                subSetList(dgvList, fncGetTable(CommDB.mcnnMate, strSQL, "KAISYA", intKaisya, "JAN", lngJAN, "TENPO", intMyTenpo) _
                            , "伝票日付", "店舗", "伝票番号", "区分", "顧客", "顧客名", "数量", "売単価", "売上計")
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "商品売上履歴", MessageBoxButtons.OK, MessageBoxIcon.Error)

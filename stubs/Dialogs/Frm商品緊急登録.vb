@@ -132,6 +132,9 @@ Namespace Frm商品緊急登録
             End If
             Dim objCalc As New cls共通.mclsTAX
             Dim decRITU As Decimal = If(objBumon.mudtBUMON(0).mintURITAX = 2, 0D, objTax.RITU)
+            ' 税率切替時の単価は部門の税番号2で（無ければ税番号1と同じ）
+            Dim objTax2 As clsTAXMF.TaxInfo = New clsTAXMF.mclsTAXMF(CommDB.mcnnMate).GetTaxInfo(objBumon.mudtBUMON(0).EffectiveTaxNo2, CInt(Format(Today, "yyyyMMdd")))
+            Dim decRITU2 As Decimal = If(objTax2 Is Nothing OrElse objBumon.mudtBUMON(0).mintURITAX = 2, decRITU, objTax2.RITU)
 
             Try
                 lngJAN = fncNextJAN()
@@ -141,8 +144,8 @@ Namespace Frm商品緊急登録
                 End If
                 Using cm As OracleCommand = CommDB.mcnnMate.CreateCommand
                     ' 課税区分 9 = 部門に従う、税番号 0 = 部門の税番号
-                    cm.CommandText = "INSERT INTO SYOHN (KAISYA, TENPO, CD, NM, BUMON, TEIKA, UKIN, UKINS, DKIN, DKINS, URITAX, TAXNO1)" &
-                                     " VALUES (:KAISYA, :TENPO, :CD, :NM, :BUMON, :UKIN, :UKIN2, :UKINS, :DKIN, :DKINS, 9, 0)"
+                    cm.CommandText = "INSERT INTO SYOHN (KAISYA, TENPO, CD, NM, BUMON, TEIKA, UKIN, UKINS, UKIN_K2, UKINS_K2, DKIN, DKINS, URITAX, TAXNO1)" &
+                                     " VALUES (:KAISYA, :TENPO, :CD, :NM, :BUMON, :UKIN, :UKIN2, :UKINS, :UKIN3, :UKINS2, :DKIN, :DKINS, 9, 0)"
                     cm.Parameters.Add("KAISYA", fncKaisya())
                     cm.Parameters.Add("TENPO", If(gintInSyohnTenpoLock = 1, 0, gintInTenpo))
                     cm.Parameters.Add("CD", lngJAN)
@@ -151,6 +154,8 @@ Namespace Frm商品緊急登録
                     cm.Parameters.Add("UKIN", decUKIN)
                     cm.Parameters.Add("UKIN2", decUKIN)
                     cm.Parameters.Add("UKINS", objCalc.GetPriceWithTax(decUKIN, decRITU, 0, gintIn端数処理))
+                    cm.Parameters.Add("UKIN3", decUKIN)
+                    cm.Parameters.Add("UKINS2", objCalc.GetPriceWithTax(decUKIN, decRITU2, 0, gintIn端数処理))
                     cm.Parameters.Add("DKIN", decDKIN)
                     cm.Parameters.Add("DKINS", objCalc.GetPriceWithTax(decDKIN, decRITU, 0, gintIn端数処理))
                     cm.ExecuteNonQuery()

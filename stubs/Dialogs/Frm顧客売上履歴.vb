@@ -34,7 +34,7 @@ Namespace Frm顧客売上履歴
             Dim intKaisya As Integer = CInt(Val(CommDB.Xml初期設定.Xml会社))
             Try
                 strSQL = "SELECT MAX(NM) AS NM FROM KMF WHERE KAISYA = :KAISYA AND CCD = :CCD"
-                Me.Text = "顧客売上履歴  " & lngCCD & " " & CStr(fncGetTable(CommDB.mcnnMate, strSQL, "KAISYA", intKaisya, "CCD", lngCCD).Rows(0)(0))
+                Me.Text = "顧客売上履歴  " & lngCCD & " " & fncGetTable(CommDB.mcnnMate, strSQL, "KAISYA", intKaisya, "CCD", lngCCD).Rows(0)(0).ToString
 
                 ' 商品名は店舗の行、無ければ店舗0の行
                 strSQL = "SELECT A.DDATE, A.TENPO, A.DENP, CASE A.KUBN WHEN 1 THEN '売上' ELSE '返品' END AS KUBN_NM" &
@@ -42,9 +42,9 @@ Namespace Frm顧客売上履歴
                          ", A.KOSU, A.URKIN, A.URKEI" &
                          " FROM URTZM A" &
                          " WHERE A.KAISYA = :KAISYA AND A.CCD = :CCD AND A.BGYO = 0 AND A.DELDATE = 0"
-                If intSyoriTenpo <> 99999 Then strSQL &= " AND A.TENPO = " & intMyTenpo
+                If intSyoriTenpo <> 99999 Then strSQL &= " AND A.TENPO = :TENPO"
                 strSQL &= " ORDER BY A.DDATE DESC, A.DENP DESC, A.GYO"
-                subSetList(dgvList, fncGetTable(CommDB.mcnnMate, strSQL, "KAISYA", intKaisya, "CCD", lngCCD) _
+                subSetList(dgvList, fncGetTable(CommDB.mcnnMate, strSQL, "KAISYA", intKaisya, "CCD", lngCCD, "TENPO", intMyTenpo) _
                            , "伝票日付", "店舗", "伝票番号", "区分", "ＪＡＮ", "商品名", "数量", "売単価", "売上計")
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "顧客売上履歴", MessageBoxButtons.OK, MessageBoxIcon.Error)
