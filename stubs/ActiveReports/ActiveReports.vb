@@ -99,8 +99,9 @@ Namespace GrapeCity.ActiveReports.Document
         Public ReadOnly Property Printer As New Printer
     End Class
 
+    ''' <summary>出力先（既定は通常使うプリンタ）</summary>
     Public Class Printer
-        Public Property PrinterName As String = ""
+        Public Property PrinterName As String = New Printing.PrinterSettings().PrinterName
     End Class
 
 End Namespace
