@@ -125,7 +125,9 @@ Namespace Frm商品緊急登録
             If lblMsg.Text <> "" Then Exit Sub
 
             ' 税込単価は部門の税率で（非課税は税抜と同じ）
-            objTax = New clsTAXMF.mclsTAXMF(CommDB.mcnnMate).GetTaxInfo(objBumon.mudtBUMON(0).EffectiveTaxNo1, CInt(Format(Today, "yyyyMMdd")))
+            Dim objTaxmf As New clsTAXMF.mclsTAXMF(CommDB.mcnnMate)
+            Dim intToday As Integer = CInt(Format(Today, "yyyyMMdd"))
+            objTax = objTaxmf.GetTaxInfo(objBumon.mudtBUMON(0).EffectiveTaxNo1, intToday)
             If objTax Is Nothing Then
                 lblMsg.Text = "税率の取得失敗"
                 Exit Sub
@@ -133,7 +135,7 @@ Namespace Frm商品緊急登録
             Dim objCalc As New cls共通.mclsTAX
             Dim decRITU As Decimal = If(objBumon.mudtBUMON(0).mintURITAX = 2, 0D, objTax.RITU)
             ' 税率切替時の単価は部門の税番号2で（無ければ税番号1と同じ）
-            Dim objTax2 As clsTAXMF.TaxInfo = New clsTAXMF.mclsTAXMF(CommDB.mcnnMate).GetTaxInfo(objBumon.mudtBUMON(0).EffectiveTaxNo2, CInt(Format(Today, "yyyyMMdd")))
+            Dim objTax2 As clsTAXMF.TaxInfo = objTaxmf.GetTaxInfo(objBumon.mudtBUMON(0).EffectiveTaxNo2, intToday)
             Dim decRITU2 As Decimal = If(objTax2 Is Nothing OrElse objBumon.mudtBUMON(0).mintURITAX = 2, decRITU, objTax2.RITU)
 
             Try
