@@ -62,8 +62,8 @@ Partial Public Class frmH0501YS
             ' Example: DecDATA6 5 and a line sum of 3 give cnt 2. The two qualifying lines with
             ' the largest decURKEN each lose 1, or a single qualifying line loses 2 over two
             ' passes. A negative cnt adds instead. Each pass walks from the largest amount down,
-            ' and passes repeat until cnt is 0.
-            Do Until cnt = 0
+            ' and passes repeat until cnt is 0. With no qualifying line no pass is made.
+            Do Until cnt = 0 OrElse arrIdx.Max() < 0
                 For j As Integer = arrIdx.Length - 1 To 0 Step -1
                     '調整終わり
                     If cnt = 0 Then Exit For
@@ -120,7 +120,7 @@ Partial Public Class frmH0501YS
             Array.Sort(arrChk, arrIdx)
             '調整金額をセット
             cnt = CInt(decTenS - sum)
-            Do Until cnt = 0
+            Do Until cnt = 0 OrElse arrIdx.Max() < 0
                 For j As Integer = arrIdx.Length - 1 To 0 Step -1
                     '調整終わり
                     If cnt = 0 Then Exit For

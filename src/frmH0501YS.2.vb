@@ -429,6 +429,7 @@ Partial Public Class frmH0501YS
                         subSetFocus_KeyControl()
                     End If
                 End If
+                objW.Dispose()
                 objW = Nothing
 
             Case 6

@@ -228,8 +228,8 @@ Partial Public Class frmH0501YS
             Me.Cursor = Cursors.Default
             Return False
         End If
-        ' CDec throws on blank or non-numeric text in the discount box.
-        Dim dtb合計 As DataTable = subAdd売上合計_区分0(CDec(CType(Me.txt小計値引, TextBox).Text), blnFunc12)
+        ' A blank discount box counts as 0.
+        Dim dtb合計 As DataTable = subAdd売上合計_区分0(CDec(fncCheck_CLng(CType(Me.txt小計値引, TextBox).Text)), blnFunc12)
         Dim 画面行 As Integer
 
         ' With blnFunc12, one payment row is added at screen row gintFunc12 for the whole total,

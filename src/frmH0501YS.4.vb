@@ -36,10 +36,10 @@ Partial Public Class frmH0501YS
         strSQL += "  ,NVL(D.NM   ,' '  ) AS KMF_NM " '客層名
         strSQL += "  ,' ' AS TITLE    "  'TITLE
         strSQL += "  ,0 AS DENP_TYPE    " '伝票ﾀｲﾌﾟ
-        ' Numbers the lines of each slip number from 1 in GYO order, e.g. GYO 10, 20, 30
-        ' become 1, 2, 3; only DENP defines the partition, so KUBN and DDATE do not restart
-        ' the count.
-        strSQL += "  ,ROW_NUMBER() OVER (PARTITION BY A.DENP ORDER BY A.GYO) AS RNUM"  '明細行
+        ' Numbers the lines of each slip from 1 in GYO order, e.g. GYO 10, 20, 30 become 1, 2,
+        ' 3; the slip is the key of the ORDER BY below, so the same slip number on another
+        ' kind, customer or date starts again at 1.
+        strSQL += "  ,ROW_NUMBER() OVER (PARTITION BY A.KUBN, A.TENPO, A.KYAKU, A.DDATE, A.DENP ORDER BY A.GYO) AS RNUM"  '明細行
         strSQL += "  ,NVL(D.ZIPCD,' '  ) AS KMF_ZIPCD " '郵便番号
         ' Oracle's || treats NULL as empty, so the blank fallback appears only when both
         ' address parts are NULL.
@@ -525,7 +525,7 @@ Partial Public Class frmH0501YS
     ''' <remarks></remarks>
     Private Function 商品緊急登録Show() As Long?
 
-        Dim objfrmKinkyu As New Frm商品緊急登録.Frm商品緊急登録
+        Using objfrmKinkyu As New Frm商品緊急登録.Frm商品緊急登録
 
         With objfrmKinkyu
             .gstrInPGMID = gstrPGMID
@@ -543,6 +543,7 @@ Partial Public Class frmH0501YS
                 Return .SyohnCd
             End If
         End With
+        End Using
 
     End Function
 

@@ -145,25 +145,24 @@ Partial Public Class frmH0501YS
     Private Sub subXml_画面定義_Read()
 
         '** XmlReadVal.vb内で定義されている
-        Dim sReader As IO.StreamReader
+        Dim sReader As IO.StreamReader = Nothing
         Dim XmlSerial As Xml.Serialization.XmlSerializer
         Dim strPath As String = gstrAPL_PATH & C_FILE_MyXML
         Dim strMsg As String
 
         XmlSerial = New Xml.Serialization.XmlSerializer(GetType(XmlData))
-        ' Encoding.Default reads the file in the system ANSI code page.
-        sReader = New IO.StreamReader(strPath, System.Text.Encoding.Default)
-
-        ' Any failure while reading the settings or mapping them to the screen ends the whole
-        ' program after the message.
+        ' Any failure while opening or reading the settings or mapping them to the screen ends the
+        ' whole program after the message.
         Try
+            ' Encoding.Default reads the file in the system ANSI code page.
+            sReader = New IO.StreamReader(strPath, System.Text.Encoding.Default)
             mXml画面定義 = CType(XmlSerial.Deserialize(sReader), XmlData)
             sReader.Close()
             ' Must run before the screen setup, which reads the item definitions filled here.
             Call subXml_to_項目Data()
             Call sub画面項目セット処理()
         Catch ex As Exception
-            sReader.Close()
+            If sReader IsNot Nothing Then sReader.Close()
             strMsg = "運用設定情報の取得エラー" & Chr(13) & Chr(10) & "プログラムを終了します"
             MessageBox.Show(strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End

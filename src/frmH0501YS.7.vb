@@ -31,9 +31,9 @@ Partial Public Class frmH0501YS
 
         Select Case e.KeyCode
             Case Keys.OemPlus, Keys.Add
-                lngJAN = CType(sender, GrapeCity.Win.MultiRow.NumericUpDownEditingControl).Value
                 '＋キー
                 If mrsMeisai.CurrentCell.Name = "JAN" Then
+                    lngJAN = CType(sender, GrapeCity.Win.MultiRow.NumericUpDownEditingControl).Value
                     ' Zero or empty input leaves the key to the control.
                     If 0 < CLng(lngJAN) Then
                         'EOSコード伝票入力からJANコードを取得
@@ -82,6 +82,7 @@ Partial Public Class frmH0501YS
                             End If
 
                         End If
+                        objAe.Dispose()
 
                     End If
 
@@ -97,6 +98,7 @@ Partial Public Class frmH0501YS
                         Me.mrsMeisai.Focus()
                         SelectionActions.MoveToNextCell.Execute(Me.mrsMeisai)
                     End If
+                    objSYCATA_Get.Dispose()
 
                 ElseIf intCell = Template_H0501YS1.JAN.CellIndex Then
                     '商品検索
@@ -122,6 +124,7 @@ Partial Public Class frmH0501YS
                         'キー無効化
                         e.Handled = True
                     End If
+                    objSYOHN.Dispose()
 
                 ElseIf intCell = Template_H0501YS1.BUMON.CellIndex Then
 
@@ -165,6 +168,7 @@ Partial Public Class frmH0501YS
                 Me.mrsMeisai.Focus()
                 SelectionActions.MoveToNextCell.Execute(Me.mrsMeisai)
             End If
+            objSYCATA_Get.Dispose()
 
         ElseIf intCell = Template_H0501YS1.JAN.CellIndex Then
             '商品検索
@@ -187,6 +191,7 @@ Partial Public Class frmH0501YS
                 SelectionActions.MoveToNextCell.Execute(Me.mrsMeisai)
 
             End If
+            objSYOHN.Dispose()
 
         ElseIf intCell = Template_H0501YS1.BUMON.CellIndex Then
             'Add S 2013/4/23

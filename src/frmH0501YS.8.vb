@@ -136,8 +136,9 @@ Partial Public Class frmH0501YS
 
                     Dim objTAX_U As New cls共通.mclsTAX
                     ' The customer price is taken as pre-tax, and the tax-included price is worked
-                    ' out from it.
+                    ' out from it; a tax-exempt item (kind 2) keeps the same price.
                     decURKINS = objTAX_U.GetPriceWithTax(decURKIN, udtTAXFrom1.RITU, 0, gint端数処理)
+                    If gobjSYOHN.mudtSYOHN(0).mintURITAX = 2 Then decURKINS = decURKIN
 
                     With gobjSYOHN.mudtSYOHN(0)
                         If .mdecTEIKA <> 0 Then

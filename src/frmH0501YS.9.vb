@@ -470,7 +470,7 @@ Partial Public Class frmH0501YS
             gobjKmf.mintKaisya = gintIni会社
             ' KYAKU takes the master's code when the customer is found, otherwise the typed
             ' number. lngCCD below always keeps the typed number.
-            If gobjKmf.fncGetByCCD(CLng(txt顧客.Text)) Then
+            If gobjKmf.fncGetByCCD(fncCheck_CLng(txt顧客.Text)) Then
                 .mudtKey.lngKYAKU = gobjKmf.mudtKMF(0).mlngCD          '顧客コード
             Else
                 .mudtKey.lngKYAKU = fncCheck_CLng(txt顧客.Text)          '顧客コード
@@ -535,8 +535,9 @@ Partial Public Class frmH0501YS
                     End If
                 End If
 
-                ' Only decNEBKS is checked for the discount flag; decNEBK is not.
-                If Not gudtMeisai(intLine1).decNEBKS = 0 Then
+                ' Tax kind 1 is checked on decNEBKS and the other kinds on decNEBK, as for the
+                ' markdown rate.
+                If Not If(gudtMeisai(intLine1).intTAXKUBN = 1, gudtMeisai(intLine1).decNEBKS, gudtMeisai(intLine1).decNEBK) = 0 Then
                     gudtMeisai(intLine1).intNKUBN = 1
                 End If
 

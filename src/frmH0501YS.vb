@@ -65,6 +65,7 @@ Partial Public Class frmH0501YS
             ' ShowDialog blocks until the history form closes, so the repaint and the focus change
             ' run only after the user returns.
             ofrm.ShowDialog()
+            ofrm.Dispose()
 
             Me.Refresh()
         End If
@@ -103,6 +104,7 @@ Partial Public Class frmH0501YS
             .intMyTenpo = CInt(Me.txtTenpo.Text)
         End With
         ofrm.ShowDialog()
+        ofrm.Dispose()
         Me.Refresh()
 
     End Sub

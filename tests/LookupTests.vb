@@ -76,6 +76,7 @@ Public Class LookupTests
     Public Sub JANでプラスを押すと一致が1件のEOSコードはJANになる()
         Using frm = LineTests.OpenLines()
             Sql("UPDATE syohn SET eoscd = 123 WHERE cd = 4901234567894;")
+            KeyInCell(frm, "CATALOG", "", Keys.Add)     'JAN 以外のセルでは何もしない
             KeyInCell(frm, "JAN", "123", Keys.Add)
             Assert.Equal(4901234567894D, CDec(frm.mrsMeisai(0, "JAN").Value))
             Assert.Equal("湯呑", frm.mrsMeisai(0, "JAN_NM").Value)

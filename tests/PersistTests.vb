@@ -51,6 +51,7 @@ Public Class PersistTests
     <Fact>
     Public Sub F12で伝票を税率別行と入金行と共に登録し画面を空ける()
         Using frm = LineTests.OpenThreeLines()
+            frm.txt小計値引.Text = ""        '小計値引の欄を消したまま
             Key(frm, 12)
             Assert.Equal("0:2294 1:2294 101:10/130 101:8/64", TRows())
             Assert.Equal("4901234567894:1:300 4901234567801:1:800 0:1:1000", Rows("jan || ':' || kosu || ':' || urkei", "urtzm"))

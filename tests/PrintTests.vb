@@ -62,9 +62,10 @@ Public Class PrintTests
         Using frm = OpenForPrint()
             AddSlip(1, Today, 1, blnTwoRates:=True)
             AddSlip(2, Today, 1)
+            AddSlip(2, Today.AddDays(-1), 1)       '同じ伝票番号の前日の伝票
             AddSlip(3, Today, 1, intTerm:=6)        '他の端末
-            Assert.Equal(6, PressF9(frm))
-            Assert.Equal(6, PrintedPages())
+            Assert.Equal(9, PressF9(frm))
+            Assert.Equal(9, PrintedPages())
             Dim rows = gdtbPrint.Select("DENP = 1", "DENP_TYPE, GYO")
             Assert.Equal({"納  品  書", "納  品  書", "納  品  書（控）", "納  品  書（控）", "受  領  書", "受  領  書"},
                          rows.Select(Function(r) CStr(r("TITLE"))))
@@ -73,8 +74,8 @@ Public Class PrintTests
             Assert.Equal({1640D, 140D}, {CDec(rows(0)("TURIAGE")), CDec(rows(0)("TAX"))})
             Assert.Equal("卸売", rows(0)("SNAME1_NM"))
             Assert.Equal("東京都千代田区1-1", rows(0)("KMF_ADDR"))
-            Assert.Equal(3, gdtbPrint.Select("DENP = 2").Length)
-            Assert.Equal("1:0,2:0,3:1", Flags())
+            Assert.Equal({1D, 1D}, gdtbPrint.Select("DENP = 2 AND DENP_TYPE = 0").Select(Function(r) CDec(r("RNUM"))))
+            Assert.Equal("1:0,2:0,2:0,3:1", Flags())
         End Using
     End Sub
 
