@@ -77,7 +77,7 @@ Namespace FrmDENP_Get
                     subCond("SEQ", gintIn伝票番号)
                     subCond("KYAKU", glngIn顧客)
                     strSQL &= " " & gstrInWhere & " GROUP BY A.S_DATE, A.TENPO, A.SEQ ORDER BY A.S_DATE DESC, A.SEQ DESC"
-                    subSetList(dgvList, fncGetTable(mcnnMate, strSQL, lstParam.ToArray) _
+                    subSetList(dgvList, fncSelect(mcnnMate, strSQL, lstParam.ToArray) _
                                , "受注日", "店舗", "予約NO", "顧客", "顧客名", "担当者", "行数", "残数")
                 ElseIf gintInDenpNo = 35 Then
                     Me.Text = "売上伝票検索"
@@ -92,7 +92,7 @@ Namespace FrmDENP_Get
                     subCond("DENP", gintIn伝票番号)
                     subCond("CCD", glngIn顧客)
                     strSQL &= " " & gstrInWhere & " ORDER BY A.DDATE DESC, A.DENP DESC"
-                    subSetList(dgvList, fncGetTable(mcnnMate, strSQL, lstParam.ToArray) _
+                    subSetList(dgvList, fncSelect(mcnnMate, strSQL, lstParam.ToArray) _
                                , "区分", "伝票日付", "伝票番号", "店舗", "レジ", "顧客", "顧客名", "担当者", "売上金", "処理日")
                 End If
             Catch ex As Exception

@@ -98,9 +98,9 @@ Namespace FrmMs_Get
 
             Try
                 If txtCond1 Is Nothing Then
-                    subSetList(dgvList, fncGetTable(mcnnDefault, strSQL, "KAISYA", mintInKaisya, "MAIN", mintInMasterSub), "コード", "名称")
+                    subSetList(dgvList, fncSelect(mcnnDefault, strSQL, "KAISYA", mintInKaisya, "MAIN", mintInMasterSub), "コード", "名称")
                 Else
-                    subSetList(dgvList, fncGetTable(mcnnDefault, strSQL, "KAISYA", mintInKaisya, "MAIN", mintInMasterSub _
+                    subSetList(dgvList, fncSelect(mcnnDefault, strSQL, "KAISYA", mintInKaisya, "MAIN", mintInMasterSub _
                                                     , "FROM1", fncToLng(txtCond1(0).Text), "TO1", fncToLng(txtCond1(1).Text)), "コード", "名称")
                 End If
             Catch ex As Exception

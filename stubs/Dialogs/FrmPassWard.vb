@@ -28,7 +28,7 @@ Namespace FrmPassWard
         Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
             Dim dtb As DataTable
             Try
-                dtb = fncGetTable(mcnnDefault, "SELECT COUNT(*) AS CNT FROM SYSTM WHERE KAISYA = :KAISYA AND DENPPASS = :PASS" _
+                dtb = fncSelect(mcnnDefault, "SELECT COUNT(*) AS CNT FROM SYSTM WHERE KAISYA = :KAISYA AND DENPPASS = :PASS" _
                                   , "KAISYA", mintDefaultKaisya, "PASS", fncToLng(txtPassWord.Text))
             Catch ex As Exception
                 lblMsg.Text = ex.Message

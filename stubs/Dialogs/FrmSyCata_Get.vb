@@ -37,7 +37,7 @@ Namespace FrmSyCata_Get
             Dim dtb As DataTable
             Try
                 If DataSouse Is Nothing Then
-                    dtb = fncGetTable(mcnnDefault,
+                    dtb = fncSelect(mcnnDefault,
                         "SELECT C.KAISYA, C.NM, C.JAN, MAX(S.NM) AS SYOHN_NM FROM SYCATA C" &
                         " LEFT JOIN SYOHN S ON S.KAISYA = C.KAISYA AND S.CD = C.JAN" &
                         " WHERE C.KAISYA = :KAISYA AND C.DELDATE = 0 GROUP BY C.KAISYA, C.NM, C.JAN ORDER BY C.NM, C.JAN", "KAISYA", mintDefaultKaisya)
@@ -50,7 +50,7 @@ Namespace FrmSyCata_Get
                     dtb.Columns.Add("JAN", GetType(Long))
                     dtb.Columns.Add("SYOHN_NM", GetType(String))
                     For Each udt As clsSYCATA.mclsSYCATA.Data In DataSouse
-                        Dim dtbNM As DataTable = fncGetTable(mcnnDefault, "SELECT MAX(NM) AS NM FROM SYOHN WHERE KAISYA = :KAISYA AND CD = :CD" _
+                        Dim dtbNM As DataTable = fncSelect(mcnnDefault, "SELECT MAX(NM) AS NM FROM SYOHN WHERE KAISYA = :KAISYA AND CD = :CD" _
                                                              , "KAISYA", udt.mintKAISYA, "CD", udt.mlngJAN)
                         dtb.Rows.Add(udt.mintKAISYA, udt.mstrNM, udt.mlngJAN, dtbNM.Rows(0)(0))
                     Next

@@ -1,5 +1,4 @@
 ' Stand-in for the maker's emergency product registration Frm商品緊急登録: saves a new SYOHN row under the next in-store JAN.
-Imports Oracle.DataAccess.Client
 
 Namespace Frm商品緊急登録
 
@@ -36,13 +35,8 @@ Namespace Frm商品緊急登録
 
         Public Sub New()
             Dim intTop As Integer = 16
-            Me.Text = "商品緊急登録"
+            subInitDialog(Me, "商品緊急登録")
             Me.ClientSize = New Size(460, 230)
-            Me.StartPosition = FormStartPosition.CenterParent
-            Me.FormBorderStyle = FormBorderStyle.FixedDialog
-            Me.MaximizeBox = False
-            Me.MinimizeBox = False
-            Me.ShowInTaskbar = False
             For Each objRow In {New Object() {"商品名:", txtNM, 300}, New Object() {"部門:", txtBumon, 80} _
                               , New Object() {"売価(税抜):", txtUKIN, 120}, New Object() {"原価(税抜):", txtDKIN, 120}}
                 Me.Controls.Add(New Label With {.Text = CStr(objRow(0)), .AutoSize = False, .TextAlign = ContentAlignment.MiddleRight, .Bounds = New Rectangle(8, intTop + 2, 100, 20)})
@@ -144,24 +138,14 @@ Namespace Frm商品緊急登録
                     lblMsg.Text = "JAN " & gintJan_Head & " の空き番号がありません"
                     Exit Sub
                 End If
-                Using cm As OracleCommand = CommDB.mcnnMate.CreateCommand
-                    ' 課税区分 9 = 部門に従う、税番号 0 = 部門の税番号
-                    cm.CommandText = "INSERT INTO SYOHN (KAISYA, TENPO, CD, NM, BUMON, TEIKA, UKIN, UKINS, UKIN_K2, UKINS_K2, DKIN, DKINS, URITAX, TAXNO1)" &
-                                     " VALUES (:KAISYA, :TENPO, :CD, :NM, :BUMON, :UKIN, :UKIN2, :UKINS, :UKIN3, :UKINS2, :DKIN, :DKINS, 9, 0)"
-                    cm.Parameters.Add("KAISYA", fncKaisya())
-                    cm.Parameters.Add("TENPO", If(gintInSyohnTenpoLock = 1, 0, gintInTenpo))
-                    cm.Parameters.Add("CD", lngJAN)
-                    cm.Parameters.Add("NM", Trim(txtNM.Text))
-                    cm.Parameters.Add("BUMON", objBumon.mudtBUMON(0).mintCD)
-                    cm.Parameters.Add("UKIN", decUKIN)
-                    cm.Parameters.Add("UKIN2", decUKIN)
-                    cm.Parameters.Add("UKINS", objCalc.GetPriceWithTax(decUKIN, decRITU, 0, gintIn端数処理))
-                    cm.Parameters.Add("UKIN3", decUKIN)
-                    cm.Parameters.Add("UKINS2", objCalc.GetPriceWithTax(decUKIN, decRITU2, 0, gintIn端数処理))
-                    cm.Parameters.Add("DKIN", decDKIN)
-                    cm.Parameters.Add("DKINS", objCalc.GetPriceWithTax(decDKIN, decRITU, 0, gintIn端数処理))
-                    cm.ExecuteNonQuery()
-                End Using
+                ' 課税区分 9 = 部門に従う、税番号 0 = 部門の税番号
+                fncExecute(CommDB.mcnnMate, "INSERT INTO SYOHN (KAISYA, TENPO, CD, NM, BUMON, TEIKA, UKIN, UKINS, UKIN_K2, UKINS_K2, DKIN, DKINS, URITAX, TAXNO1)" &
+                           " VALUES (:KAISYA, :TENPO, :CD, :NM, :BUMON, :UKIN, :UKIN2, :UKINS, :UKIN3, :UKINS2, :DKIN, :DKINS, 9, 0)",
+                           "KAISYA", fncKaisya(), "TENPO", If(gintInSyohnTenpoLock = 1, 0, gintInTenpo), "CD", lngJAN, "NM", Trim(txtNM.Text),
+                           "BUMON", objBumon.mudtBUMON(0).mintCD, "UKIN", decUKIN, "UKIN2", decUKIN,
+                           "UKINS", objCalc.GetPriceWithTax(decUKIN, decRITU, 0, gintIn端数処理), "UKIN3", decUKIN,
+                           "UKINS2", objCalc.GetPriceWithTax(decUKIN, decRITU2, 0, gintIn端数処理), "DKIN", decDKIN,
+                           "DKINS", objCalc.GetPriceWithTax(decDKIN, decRITU, 0, gintIn端数処理))
             Catch ex As Exception
                 lblMsg.Text = ex.Message
                 Exit Sub
@@ -176,7 +160,7 @@ Namespace Frm商品緊急登録
             Dim strHead As String = gintJan_Head.ToString
             Dim lngUnit As Long = CLng(10 ^ (12 - strHead.Length))      '本体12桁のうち先頭以外
             Dim lngLow As Long = gintJan_Head * lngUnit
-            Dim dtb As DataTable = fncGetTable(CommDB.mcnnMate, "SELECT MAX(CD) AS CD FROM SYOHN WHERE KAISYA = :KAISYA AND CD BETWEEN :LOW AND :HIGH" _
+            Dim dtb As DataTable = fncSelect(CommDB.mcnnMate, "SELECT MAX(CD) AS CD FROM SYOHN WHERE KAISYA = :KAISYA AND CD BETWEEN :LOW AND :HIGH" _
                                                , "KAISYA", fncKaisya(), "LOW", lngLow * 10, "HIGH", (lngLow + lngUnit) * 10 - 1)
             Dim lngBody As Long = If(IsDBNull(dtb.Rows(0)(0)), lngLow, CLng(dtb.Rows(0)(0)) \ 10) + 1
             If lngLow + lngUnit <= lngBody Then Return 0

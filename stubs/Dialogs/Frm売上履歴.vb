@@ -34,11 +34,11 @@ Public MustInherit Class mFrm売上履歴
                         , ByVal ParamArray strHead() As String)
         Dim intKaisya As Integer = CInt(Val(CommDB.Xml初期設定.Xml会社))
         Try
-            Me.Text = mstrTitle & "  " & lngCD & " " & fncGetTable(CommDB.mcnnMate, strNmSQL, "KAISYA", intKaisya, strKey, lngCD, "TENPO", intMyTenpo).Rows(0)(0).ToString
+            Me.Text = mstrTitle & "  " & lngCD & " " & fncSelect(CommDB.mcnnMate, strNmSQL, "KAISYA", intKaisya, strKey, lngCD, "TENPO", intMyTenpo).Rows(0)(0).ToString
 
             If intSyoriTenpo <> 99999 Then strSQL &= " AND A.TENPO = :TENPO"
             strSQL &= " ORDER BY A.DDATE DESC, A.DENP DESC, A.GYO"
-            subSetList(dgvList, fncGetTable(CommDB.mcnnMate, strSQL, "KAISYA", intKaisya, strKey, lngCD, "TENPO", intMyTenpo), strHead)
+            subSetList(dgvList, fncSelect(CommDB.mcnnMate, strSQL, "KAISYA", intKaisya, strKey, lngCD, "TENPO", intMyTenpo), strHead)
         Catch ex As Exception
             MessageBox.Show(ex.Message, mstrTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

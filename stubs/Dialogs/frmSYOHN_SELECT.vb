@@ -67,7 +67,7 @@ Namespace frmSYOHN_SELECT
                      "        WHERE T.KAISYA = S.KAISYA AND T.CD = S.CD AND T.TENPO = :TENPO2)))" &
                      " ORDER BY S.CD"
             Try
-                subSetList(dgvList, fncGetTable(CommDB.mcnnMate, strSQL, "KAISYA", mintInKaisya _
+                subSetList(dgvList, fncSelect(CommDB.mcnnMate, strSQL, "KAISYA", mintInKaisya _
                                                 , "NM", "%" & Trim(txtName.Text) & "%", "TENPO", intTenpo, "TENPO2", intTenpo) _
                            , "ＪＡＮ", "商品名", "部門", "売単価")
             Catch ex As Exception

@@ -1,25 +1,29 @@
 ' Stand-in for the maker's dialog libraries: common layout and query helpers of the list dialogs.
-Imports Oracle.DataAccess.Client
 
 Friend Module modDialogs
 
 #Region "画面"
+    '   ダイアログ共通（親の中央・固定枠・最大化最小化なし）
+    Friend Sub subInitDialog(ByVal frm As Form, ByVal strTitle As String)
+        With frm
+            .Text = strTitle
+            .StartPosition = FormStartPosition.CenterParent
+            .FormBorderStyle = FormBorderStyle.FixedDialog
+            .MaximizeBox = False
+            .MinimizeBox = False
+            .ShowInTaskbar = False
+        End With
+    End Sub
+
     '   一覧ダイアログの共通レイアウト（上:条件 / 中:一覧 / 下:ボタン）
     Friend Sub subInitListForm(ByVal frm As Form, ByVal strTitle As String _
                              , ByVal dgv As DataGridView, ByVal btnOK As Button, ByVal btnCancel As Button _
                              , Optional ByVal pnlCond As Panel = Nothing)
         Dim pnlBtn As New Panel With {.Dock = DockStyle.Bottom, .Height = 44}
 
-        With frm
-            .Text = strTitle
-            .Size = New Size(640, 450)
-            .StartPosition = FormStartPosition.CenterParent
-            .FormBorderStyle = FormBorderStyle.FixedDialog
-            .MaximizeBox = False
-            .MinimizeBox = False
-            .ShowInTaskbar = False
-            .KeyPreview = True
-        End With
+        subInitDialog(frm, strTitle)
+        frm.Size = New Size(640, 450)
+        frm.KeyPreview = True
 
         With dgv
             .Dock = DockStyle.Fill
@@ -68,15 +72,8 @@ Friend Module modDialogs
     Friend Sub subInitPassForm(ByVal frm As Form, ByVal strTitle As String, ByVal txtPass As TextBox, ByVal lblMsg As Label _
                              , ByVal btnOK As Button, ByVal btnCancel As Button)
         Dim lbl As New Label With {.Text = "パスワード:", .AutoSize = True, .Location = New Point(16, 23)}
-        With frm
-            .Text = strTitle
-            .ClientSize = New Size(320, 130)
-            .StartPosition = FormStartPosition.CenterParent
-            .FormBorderStyle = FormBorderStyle.FixedDialog
-            .MaximizeBox = False
-            .MinimizeBox = False
-            .ShowInTaskbar = False
-        End With
+        subInitDialog(frm, strTitle)
+        frm.ClientSize = New Size(320, 130)
         txtPass.PasswordChar = "*"c
         txtPass.SetBounds(110, 20, 190, 23)
         lblMsg.SetBounds(16, 52, 290, 20)
@@ -136,20 +133,6 @@ Friend Module modDialogs
 #End Region
 
 #Region "ＤＢ"
-    '   SQL → DataTable（objParam は 名前, 値 の組）
-    Friend Function fncGetTable(ByVal cnn As OracleConnection, ByVal strSQL As String, ByVal ParamArray objParam() As Object) As DataTable
-        Dim dtb As New DataTable
-        Using cm As OracleCommand = cnn.CreateCommand
-            cm.CommandType = CommandType.Text
-            cm.CommandText = strSQL
-            For intI As Integer = 0 To objParam.Length - 2 Step 2
-                cm.Parameters.Add(CStr(objParam(intI)), objParam(intI + 1))
-            Next
-            Call New OracleDataAdapter(cm).Fill(dtb)
-        End Using
-        Return dtb
-    End Function
-
     '   商品名の式（店舗の行、無ければ店舗0の行。intLock=1 は店舗0だけ）
     Friend Function fncSyohnNmSQL(ByVal strKaisya As String, ByVal strJAN As String, ByVal strTenpo As String, ByVal intLock As Integer) As String
         Dim strSel As String = "(SELECT S.NM FROM SYOHN S WHERE S.KAISYA = " & strKaisya & " AND S.CD = " & strJAN & " AND S.TENPO = "

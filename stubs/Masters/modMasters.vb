@@ -1,4 +1,4 @@
-' Stand-in helper for the maker's master libraries: runs parameterised SQL and fills the m... structures by column name.
+' Stand-in helper for the maker's master libraries, compiled into the dialog library too: runs parameterised SQL and fills the m... structures by column name.
 Imports System.Reflection
 Imports System.Text.RegularExpressions
 Imports Oracle.DataAccess.Client
