@@ -245,6 +245,13 @@ Namespace clsCommDB
             Return obj
         End Function
 
+        ''' <summary>バインド変数を付ける（名前,値,名前,値…）</summary>
+        Friend Sub subParams(ByVal cmd As OracleCommand, ParamArray objParam() As Object)
+            For i As Integer = 0 To objParam.Length - 2 Step 2
+                cmd.Parameters.Add(CStr(objParam(i)), objParam(i + 1))
+            Next
+        End Sub
+
         ''' <summary>
         ''' ＳＱＬを実行し、各行を T に詰めたリストを返す
         ''' objParam：バインド変数 名前,値,名前,値…
@@ -253,9 +260,7 @@ Namespace clsCommDB
             Dim lst As New List(Of T)
             Using cmd As OracleCommand = cnn.CreateCommand()
                 cmd.CommandText = strSQL
-                For i As Integer = 0 To objParam.Length - 2 Step 2
-                    cmd.Parameters.Add(CStr(objParam(i)), objParam(i + 1))
-                Next
+                subParams(cmd, objParam)
                 Using dr As OracleDataReader = cmd.ExecuteReader()
                     Dim miCol(dr.FieldCount - 1) As MemberInfo
                     For i As Integer = 0 To dr.FieldCount - 1

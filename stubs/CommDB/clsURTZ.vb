@@ -343,12 +343,6 @@ Namespace clsURTZ
                                      "KUBN", .intKUBN, "KYAKU", .lngKYAKU, "DDATE", .intDDATE, "DENP", .intDENP}
             End With
         End Function
-
-        Private Shared Sub subParams(ByVal cmd As OracleCommand, ParamArray objParam() As Object)
-            For i As Integer = 0 To objParam.Length - 2 Step 2
-                cmd.Parameters.Add(CStr(objParam(i)), objParam(i + 1))
-            Next
-        End Sub
 #End Region
 
     End Class
