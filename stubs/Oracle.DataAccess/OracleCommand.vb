@@ -12,21 +12,13 @@ Namespace Oracle.DataAccess.Client
 
         Private Const mcstrSavePoint As String = "ora_stmt"
 
-        Public Property Connection As OracleConnection
-        Public Property Transaction As OracleTransaction
+        Friend Property Connection As OracleConnection
         Public Property CommandText As String = ""
         Public Property CommandType As CommandType = CommandType.Text
         Public Property BindByName As Boolean
         Public ReadOnly Property Parameters As New OracleParameterCollection
 
 #Region "[　生成　]"
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal strSQL As String)
-            CommandText = strSQL
-        End Sub
-
         Public Sub New(ByVal strSQL As String, ByVal cnn As OracleConnection)
             CommandText = strSQL
             Connection = cnn
@@ -132,16 +124,6 @@ Namespace Oracle.DataAccess.Client
             mlstItems.Add(prm)
             Return prm
         End Function
-
-        Public Sub Clear()
-            mlstItems.Clear()
-        End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mlstItems.Count
-            End Get
-        End Property
     End Class
 
 End Namespace

@@ -14,24 +14,12 @@ Namespace Oracle.DataAccess.Client
         Friend mtrnActive As OracleTransaction      '実行中のトランザクション
 
 #Region "[　生成　]"
-        Public Sub New()
-        End Sub
-
         Public Sub New(ByVal strConnectionString As String)
             mstrConnectionString = strConnectionString
         End Sub
 #End Region
 
 #Region "[　属性　]"
-        Public Property ConnectionString As String
-            Get
-                Return mstrConnectionString
-            End Get
-            Set(ByVal value As String)
-                mstrConnectionString = value
-            End Set
-        End Property
-
         Public ReadOnly Property State As ConnectionState
             Get
                 If mcnnNpg Is Nothing Then Return ConnectionState.Closed
@@ -120,12 +108,6 @@ Namespace Oracle.DataAccess.Client
             mcnnOra = cnn
             mtrnNpg = trn
         End Sub
-
-        Public ReadOnly Property Connection As OracleConnection
-            Get
-                Return mcnnOra
-            End Get
-        End Property
 
         Public Sub Commit()
             mtrnNpg.Commit()

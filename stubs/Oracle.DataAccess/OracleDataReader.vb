@@ -42,24 +42,9 @@ Namespace Oracle.DataAccess.Client
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(ByVal strName As String) As Object
-            Get
-                For i As Integer = 0 To mstrNames.Length - 1
-                    If String.Equals(mstrNames(i), strName, StringComparison.OrdinalIgnoreCase) Then Return GetValue(i)
-                Next
-                Throw New IndexOutOfRangeException(strName)
-            End Get
-        End Property
-
         Public ReadOnly Property FieldCount As Integer
             Get
                 Return mstrNames.Length
-            End Get
-        End Property
-
-        Public ReadOnly Property HasRows As Boolean
-            Get
-                Return mlstRows.Count > 0
             End Get
         End Property
 
@@ -70,10 +55,6 @@ Namespace Oracle.DataAccess.Client
         Public Function GetValue(ByVal i As Integer) As Object
             If mintRow < 0 OrElse mintRow >= mlstRows.Count Then Throw New InvalidOperationException("行がありません。")
             Return mlstRows(mintRow)(i)
-        End Function
-
-        Public Function IsDBNull(ByVal i As Integer) As Boolean
-            Return TypeOf GetValue(i) Is DBNull
         End Function
 
         Public Sub Close()
@@ -94,10 +75,6 @@ Namespace Oracle.DataAccess.Client
 
         Public Sub New(ByVal cmd As OracleCommand)
             mcmdSelect = cmd
-        End Sub
-
-        Public Sub New(ByVal strSQL As String, ByVal cnn As OracleConnection)
-            mcmdSelect = New OracleCommand(strSQL, cnn)
         End Sub
 
         ''' <summary>
