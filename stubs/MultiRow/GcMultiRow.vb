@@ -5,38 +5,20 @@ Namespace GrapeCity.Win.MultiRow
 
 #Region "位置・イベント引数"
     Public Structure CellPosition
-        Private ReadOnly mintRow As Integer
-        Private ReadOnly mintCell As Integer
-        Private ReadOnly mstrName As String
+        Public ReadOnly Property RowIndex As Integer
+        Public ReadOnly Property CellIndex As Integer
+        Public ReadOnly Property CellName As String
 
         Public Sub New(ByVal rowIndex As Integer, ByVal cellIndex As Integer)
-            mintRow = rowIndex
-            mintCell = cellIndex
+            Me.RowIndex = rowIndex
+            Me.CellIndex = cellIndex
         End Sub
 
         Public Sub New(ByVal rowIndex As Integer, ByVal cellName As String)
-            mintRow = rowIndex
-            mintCell = -1
-            mstrName = cellName
+            Me.RowIndex = rowIndex
+            Me.CellIndex = -1
+            Me.CellName = cellName
         End Sub
-
-        Public ReadOnly Property RowIndex As Integer
-            Get
-                Return mintRow
-            End Get
-        End Property
-
-        Public ReadOnly Property CellIndex As Integer
-            Get
-                Return mintCell
-            End Get
-        End Property
-
-        Public ReadOnly Property CellName As String
-            Get
-                Return mstrName
-            End Get
-        End Property
     End Structure
 
     Public Class CellEventArgs
