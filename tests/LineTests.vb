@@ -50,8 +50,7 @@ Public Class LineTests
         frm.mrsMeisai.Focus()
         frm.mrsMeisai.CurrentCellPosition = New CellPosition(intRow, "KOSU")
         Pump()
-        frm.CntFP.cntFkey_Down_Chk(10)
-        Pump()
+        PressKey(frm, 10)
     End Sub
 
     ''' <summary>行ごとのセルの表示値</summary>

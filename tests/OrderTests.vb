@@ -23,8 +23,7 @@ Public Class OrderTests
     ''' <summary>伝票検索ダイアログで先頭の行を選ぶ F11</summary>
     Private Shared Sub PressF11(ByVal frm As frmH0501YS)
         Answer = Sub(f) DirectCast(f, FrmDENP_Get.mFrmDENP_Get).btnOK.PerformClick()
-        frm.CntFP.cntFkey_Down_Chk(11)
-        Pump()
+        PressKey(frm, 11)
     End Sub
 
     ''' <summary>受注の列（行順）</summary>
@@ -37,8 +36,7 @@ Public Class OrderTests
         Dim frm = OpenWithOrder()
         PressF11(frm)
         LineTests.EnterCell(frm, 1, "KOSU", "2")
-        frm.CntFP.cntFkey_Down_Chk(12)
-        Pump()
+        PressKey(frm, 12)
         Return frm
     End Function
 
@@ -62,8 +60,7 @@ Public Class OrderTests
             Sql("INSERT INTO bumon (kaisya, cd, nm, genkaritu, taxno1) VALUES (1, 10, '雑貨', 60, 1);" &
                 "INSERT INTO urtzt (kaisya, s_date, tenpo, regno, kubn, kyaku, ccd, ddate, denp, gyo, dkubn, data2, data3, data10) VALUES (1, 20261214, 1, 905, 1, 1001, 1001, 20261214, 3, 1, 0, 2, 2200, 200);" &
                 "INSERT INTO urtzm (kaisya, s_date, tenpo, regno, kubn, kyaku, ccd, ddate, denp, gyo, bgyo, mkubn, bumon, kosu, urkin, urkei, taxno, taxrate) VALUES (1, 20261214, 1, 905, 1, 1001, 1001, 20261214, 3, 1, 0, 1, 10, 2, 1000, 2000, 1, 10);")
-            frm.CntFP.cntFkey_Down_Chk(7)
-            Pump()
+            PressKey(frm, 7)
             PressF11(frm)
             Assert.Equal({"3", "905", "2026/12/14", "1001"}, {frm.txtDenp.Text, frm.txtRegi.Text, frm.txtDDate.Text, frm.txt顧客.Text})
             Assert.Equal(2, frm.mrsMeisai.RowCount)
@@ -106,15 +103,13 @@ Public Class OrderTests
     <Fact>
     Public Sub F8で伝票を削除すると受注の納品数を戻し完了を解く()
         Using frm = RegisterFromOrder()
-            frm.CntFP.cntFkey_Down_Chk(8)
-            Pump()
+            PressKey(frm, 8)
             frm.txt顧客.Text = "1001"
             frm.txtDDate.Text = "2026/12/15"
             frm.txtDenp.Text = "1"
             PressEnter(frm, "txtDenp_KeyDown", frm.txtDenp)
             Assert.Equal("50", frm.txt受注SEQ.Text)
-            frm.CntFP.cntFkey_Down_Chk(12)
-            Pump()
+            PressKey(frm, 12)
             Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM urtzt WHERE denp = 1")))
             Assert.Equal("4,3,0", Jytzm("dekosu"))
             Assert.Equal("0,20261210,0", Jytzm("udate"))

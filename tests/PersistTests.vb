@@ -4,12 +4,6 @@
 <Collection("画面")>
 Public Class PersistTests
 
-    ''' <summary>ファンクションキーを押す</summary>
-    Private Shared Sub Key(ByVal frm As frmH0501YS, ByVal intKey As Integer)
-        frm.CntFP.cntFkey_Down_Chk(intKey)
-        Pump()
-    End Sub
-
     ''' <summary>表の行を gyo 順に空白区切りで</summary>
     Private Shared Function Rows(ByVal strCols As String, ByVal strTable As String) As String
         Return CStr(Scalar("SELECT string_agg(" & strCols & ", ' ' ORDER BY gyo" & If(strTable = "urtzm", ", bgyo", "") & ") FROM " & strTable))
@@ -33,12 +27,12 @@ Public Class PersistTests
                      If strNebiki IsNot Nothing Then w.txt小計値引.Text = strNebiki
                      w.btnYes.PerformClick()
                  End Sub
-        Key(frm, 5)
+        PressKey(frm, 5)
     End Sub
 
     ''' <summary>F7・F8 の後、伝票 1 のキーを入れて Enter で読む</summary>
     Private Shared Sub LoadSlip(ByVal frm As frmH0501YS, ByVal intKey As Integer)
-        Key(frm, intKey)
+        PressKey(frm, intKey)
         frm.txt顧客.Text = "1001"
         frm.txtDDate.Text = "2026/12/15"
         frm.txtDenp.Text = "1"
@@ -52,7 +46,7 @@ Public Class PersistTests
     Public Sub F12で伝票を税率別行と入金行と共に登録し画面を空ける()
         Using frm = LineTests.OpenThreeLines()
             frm.txt小計値引.Text = ""        '小計値引の欄を消したまま
-            Key(frm, 12)
+            PressKey(frm, 12)
             Assert.Equal("0:2294 1:2294 101:10/130 101:8/64", TRows())
             Assert.Equal("4901234567894:1:300 4901234567801:1:800 0:1:1000", Rows("jan || ':' || kosu || ':' || urkei", "urtzm"))
             Assert.Equal(0, frm.mrsMeisai.RowCount)
@@ -64,7 +58,7 @@ Public Class PersistTests
     <Fact>
     Public Sub F5の会計はキャンセルなら画面に残しYesなら入金行なしで登録する()
         Using frm = LineTests.OpenThreeLines()
-            Key(frm, 5)
+            PressKey(frm, 5)
             Assert.Equal(4, frm.mrsMeisai.RowCount)
             Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM urtzt"))
             Checkout(frm)
@@ -76,11 +70,11 @@ Public Class PersistTests
     <Fact>
     Public Sub F7で読んだ伝票の変更はF12でその場に書く()
         Using frm = LineTests.OpenThreeLines()
-            Key(frm, 12)
+            PressKey(frm, 12)
             LoadSlip(frm, 7)
             Assert.Equal(300D, CDec(frm.mrsMeisai(0, "URKIN").Value))
             LineTests.EnterCell(frm, 0, "KOSU", "2")
-            Key(frm, 12)
+            PressKey(frm, 12)
             Assert.Equal("0:2624 1:2624 101:10/160 101:8/64", TRows())
             Assert.Equal("4901234567894:2:600 4901234567801:1:800 0:1:1000", Rows("jan || ':' || kosu || ':' || urkei", "urtzm"))
             Assert.Empty(Messages)
@@ -90,16 +84,16 @@ Public Class PersistTests
     <Fact>
     Public Sub F7で顧客を変えると伝票を移し移し先に伝票があれば断る()
         Using frm = LineTests.OpenThreeLines()
-            Key(frm, 12)
+            PressKey(frm, 12)
             LoadSlip(frm, 7)
             Sql("INSERT INTO kmf (kaisya, cd, ccd, nm) VALUES (1, 1002, 1002, '佐藤商店');" & SLIP1.Replace("1001", "1002"))
             frm.txt顧客.Text = "1002"
-            Key(frm, 12)
+            PressKey(frm, 12)
             Assert.StartsWith("主要項目(画面上部の内容）が変更されていますが、既にこの伝票は在ります。", Messages.Single())
             Dim strKyaku As String = "SELECT string_agg(DISTINCT kyaku::text, ' ') || ':' || COUNT(*) FROM "
             Assert.Equal("1001:3", Scalar(strKyaku & "urtzm"))
             Sql("DELETE FROM urtzt WHERE kyaku = 1002")
-            Key(frm, 12)
+            PressKey(frm, 12)
             Assert.Equal("1002:3", Scalar(strKyaku & "urtzm"))
             Assert.Equal("1002:4", Scalar(strKyaku & "urtzt"))
         End Using
@@ -108,11 +102,11 @@ Public Class PersistTests
     <Fact>
     Public Sub F8で読んだ伝票は編集できずF12で消える()
         Using frm = LineTests.OpenThreeLines()
-            Key(frm, 12)
+            PressKey(frm, 12)
             LoadSlip(frm, 8)
             Assert.True(frm.mrsMeisai.ReadOnly)
             Assert.Equal(4, frm.mrsMeisai.RowCount)
-            Key(frm, 12)
+            PressKey(frm, 12)
             Assert.Equal(0L, Scalar("SELECT (SELECT COUNT(*) FROM urtzt) + (SELECT COUNT(*) FROM urtzm)"))
             Assert.Equal(0, frm.mrsMeisai.RowCount)
         End Using
@@ -123,7 +117,7 @@ Public Class PersistTests
         Using frm = LineTests.OpenLines()
             LineTests.EnterCell(frm, 0, "JAN", "4901234567894")
             Assert.Equal("300", frm.lblTURkei.Text)
-            Key(frm, 3)
+            PressKey(frm, 3)
             Assert.Equal(0, frm.mrsMeisai.RowCount)
             Assert.Equal("0", frm.lblTURkei.Text)
             Assert.True(frm.txtTenpo.Enabled)
@@ -135,8 +129,8 @@ Public Class PersistTests
     Public Sub 既にある伝票はF12でもF5でも登録しない()
         Using frm = LineTests.OpenThreeLines()
             Sql(SLIP1)
-            Key(frm, 12)
-            Key(frm, 5)
+            PressKey(frm, 12)
+            PressKey(frm, 5)
             Assert.Equal({"既にこの伝票はあります。 新規登録処理を中止します。", "既にこの伝票はあります。 新規登録処理を中止します。"}, Messages)
             Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM urtzm"))
             Assert.Equal(4, frm.mrsMeisai.RowCount)
@@ -148,7 +142,7 @@ Public Class PersistTests
         Using frm = LineTests.OpenThreeLines()
             Settings("jikko_chk = 1")
             MessageAnswer = DialogResult.No
-            Key(frm, 12)
+            PressKey(frm, 12)
             Assert.Equal({"　新規登録処理　を実行してもいよろしいですか？　"}, Messages)
             Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM urtzt"))
             Assert.Equal(4, frm.mrsMeisai.RowCount)
@@ -166,10 +160,10 @@ Public Class PersistTests
                          p.btnOK.PerformClick()
                          If p.DialogResult <> DialogResult.Yes Then p.btnCancel.PerformClick()
                      End Sub
-            Key(frm, 7)
+            PressKey(frm, 7)
             Assert.Equal("新規", frm.lbl処理区分.Text)
             strPass = "1234"
-            Key(frm, 8)
+            PressKey(frm, 8)
             Assert.Equal("削除", frm.lbl処理区分.Text)
         End Using
     End Sub
@@ -181,7 +175,7 @@ Public Class PersistTests
                 "INSERT INTO setmf (kaisya, cd, gyo, jan, kosu, ukin, ukins) VALUES (1, 4901234567900, 1, 4901234567894, 2, 350, 385), (1, 4901234567900, 2, 4901234567801, 1, 500, 550);")
             LineTests.EnterCell(frm, 0, "JAN", "4901234567900")
             LineTests.EnterCell(frm, 0, "KOSU", "1")
-            Key(frm, 12)
+            PressKey(frm, 12)
             '構成品 700・500 と売上 1000 の差 200 を 116・83 に按分、端数 1 は大きい方へ（税込 1320 と 1100 も同じ）
             Assert.Equal("0:4901234567900:1:1000:1100 1:4901234567894:2:583:641 2:4901234567801:1:417:459",
                          Rows("bgyo || ':' || jan || ':' || kosu || ':' || urkei || ':' || urkeis", "urtzm"))
@@ -209,7 +203,7 @@ Public Class PersistTests
                 LineTests.EnterCell(frm, r, "HKIN", "105")
                 LineTests.EnterCell(frm, r, "KOSU", "1")
             Next
-            Key(frm, 12)
+            PressKey(frm, 12)
             '四捨五入で行は 116 + 116（税 22）、税率では 210 → 21
             Assert.Equal("0:231 1:231 101:10/21", TRows())
             Assert.Equal("115 116", CStr(Scalar("SELECT string_agg(urkeis::text, ' ' ORDER BY urkeis) FROM urtzm")))

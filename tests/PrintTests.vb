@@ -48,8 +48,7 @@ Public Class PrintTests
                      intPages = frmView.Viewer1.Document.Pages.Count
                      frmView.btnPrint.PerformClick()
                  End Sub
-        frm.CntFP.cntFkey_Down_Chk(9)
-        Pump()
+        PressKey(frm, 9)
         Return intPages
     End Function
 
@@ -108,8 +107,7 @@ Public Class PrintTests
         Using frm = OpenForPrint()
             AddSlip(4, Today, 0, blnTwoRates:=True)
             AddSlip(5, Today, 1)
-            frm.CntFP.cntFkey_Down_Chk(7)
-            Pump()
+            PressKey(frm, 7)
             frm.txt顧客.Text = "1001"
             frm.txtDDate.Text = Today.ToString("yyyy/MM/dd")
             frm.txtDenp.Text = "4"
@@ -127,8 +125,7 @@ Public Class PrintTests
             AddSlip(1, Today.AddMonths(-12), 1)
             AddSlip(2, Today.AddMonths(-12).AddDays(-1), 1)
             MessageAnswer = DialogResult.Yes
-            frm.CntFP.cntFkey_Down_Chk(15)
-            Pump()
+            PressKey(frm, 15)
             Assert.Contains("印刷対象外に変更します", Messages.Single())
             Assert.Equal("1:0,2:1", Flags())
         End Using
@@ -145,8 +142,7 @@ Public Class PrintTests
             LineTests.EnterCell(frm, 0, "HKIN", "1000")
             LineTests.EnterCell(frm, 0, "KOSU", "1")
             frm.chkPrint.Checked = True
-            frm.CntFP.cntFkey_Down_Chk(12)
-            Pump()
+            PressKey(frm, 12)
             Assert.Equal(3, PrintedPages())
             Assert.Equal("1:0", Flags())
             Assert.Equal(3, gdtbPrint.Select("DENP = 1 AND GYO = 1").Length)

@@ -64,8 +64,7 @@ Public Class SettingsTests
             Assert.Equal("支店", frm.lblTenpoNM.Text)
             Assert.False(frm.txtTenpo.Enabled)
             Assert.False(frm.cboTenpo.Enabled)
-            frm.CntFP.cntFkey_Down_Chk(3)
-            Pump()
+            PressKey(frm, 3)
             Assert.False(frm.txtTenpo.Enabled)
             Assert.Equal("2", frm.txtTenpo.Text)
         End Using
@@ -77,8 +76,7 @@ Public Class SettingsTests
             LineTests.EnterCell(frm, 0, "JAN", "4901234567894")
             LineTests.EnterCell(frm, 0, "KOSU", "2")
             Assert.Equal("600", frm.lblTURkei.Text)
-            frm.CntFP.cntFkey_Down_Chk(3)
-            Pump()
+            PressKey(frm, 3)
             Assert.Equal(0, frm.mrsMeisai.RowCount)
             Assert.Equal("0", frm.lblTURkei.Text)
             Assert.Equal("", frm.txt顧客.Text)
@@ -94,13 +92,11 @@ Public Class SettingsTests
         NewDatabase()
         WriteSettings()
         Using frm = OpenForm()
-            frm.CntFP.cntFkey_Down_Chk(7)
-            Pump()
+            PressKey(frm, 7)
             Assert.Equal(gstr変更処理, frm.lbl処理区分.Text)
             frm.txtRegi.Text = "901"
             frm.txtDenp.Text = "5"
-            frm.CntFP.cntFkey_Down_Chk(6)
-            Pump()
+            PressKey(frm, 6)
             Assert.Equal(処理Mode.新規, genmMode)
             Assert.Equal(gstr新規処理, frm.lbl処理区分.Text)
             Assert.Equal(gcolB新規, frm.BackColor)
@@ -123,8 +119,7 @@ Public Class SettingsTests
                          frmX.cbo印刷.SelectedItem = "TESTPRN"
                          frmX.btnYes.PerformClick()
                      End Sub
-            frm.CntFP.cntFkey_Down_Chk(17)
-            Pump()
+            PressKey(frm, 17)
             Dim strXml As String = File.ReadAllText(Path.Combine(WorkDir, "INI", "H0501YS_売上入力.xml"))
             Assert.Contains("<Xml備考>備考,0000,", strXml)
             Assert.Contains("<Xml顧客>得意先,0001,", strXml)
@@ -148,11 +143,9 @@ Public Class SettingsTests
         WriteSettings()
         Using frm = OpenForm()
             Answer = Sub(f) PickTanto(f, 8)
-            frm.CntFP.cntFkey_Down_Chk(13)      'Shift+F1 担当者変更
-            Pump()
+            PressKey(frm, 13)      'Shift+F1 担当者変更
             Assert.Equal("売場 二郎", frm.CntHP.mcntHP_NAME(9))
-            frm.CntFP.cntFkey_Down_Chk(1)
-            Pump()
+            PressKey(frm, 1)
             Assert.True(frm.IsDisposed)
             Dim strXml As String = File.ReadAllText(Environment.GetEnvironmentVariable("NNS_COMMON_XML"))
             Assert.Contains("<Xml担当者>8</Xml担当者>", strXml)

@@ -143,6 +143,12 @@ Public Module TestEnv
         CallPrivate(frm, strHandler, ctl, New KeyEventArgs(Keys.Enter))
         Pump()
     End Sub
+
+    ''' <summary>ファンクションキーを押す</summary>
+    Public Sub PressKey(ByVal frm As frmH0501YS, ByVal intKey As Integer)
+        frm.CntFP.cntFkey_Down_Chk(intKey)
+        Pump()
+    End Sub
 #End Region
 
 End Module
