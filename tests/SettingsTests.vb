@@ -40,18 +40,15 @@ Public Class SettingsTests
         WriteSettings()
         SetCommon("Xml担当者", "0")
         Dim intShown As Integer = 0
-        Dim frm = OpenAnswering(Sub(f)
-                                    intShown += 1
-                                    PickTanto(f, If(intShown = 1, 0, 7))
-                                End Sub)
-        Try
+        Using frm = OpenAnswering(Sub(f)
+                                      intShown += 1
+                                      PickTanto(f, If(intShown = 1, 0, 7))
+                                  End Sub)
             Assert.Equal(2, intShown)
             Assert.Equal("7", frm.CntHP.mcntHP_NAME(8))
             Assert.Equal("売場 一郎", frm.CntHP.mcntHP_NAME(9))
             Assert.Equal("7", frm.txtTanto.Text)
-        Finally
-            frm.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
