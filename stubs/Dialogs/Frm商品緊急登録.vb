@@ -140,10 +140,10 @@ Namespace Frm商品緊急登録
                 End If
                 ' 課税区分 9 = 部門に従う、税番号 0 = 部門の税番号
                 fncExecute(CommDB.mcnnMate, "INSERT INTO SYOHN (KAISYA, TENPO, CD, NM, BUMON, TEIKA, UKIN, UKINS, UKIN_K2, UKINS_K2, DKIN, DKINS, URITAX, TAXNO1)" &
-                           " VALUES (:KAISYA, :TENPO, :CD, :NM, :BUMON, :UKIN, :UKIN2, :UKINS, :UKIN3, :UKINS2, :DKIN, :DKINS, 9, 0)",
+                           " VALUES (:KAISYA, :TENPO, :CD, :NM, :BUMON, :UKIN, :UKIN, :UKINS, :UKIN, :UKINS2, :DKIN, :DKINS, 9, 0)",
                            "KAISYA", fncKaisya(), "TENPO", If(gintInSyohnTenpoLock = 1, 0, gintInTenpo), "CD", lngJAN, "NM", Trim(txtNM.Text),
-                           "BUMON", objBumon.mudtBUMON(0).mintCD, "UKIN", decUKIN, "UKIN2", decUKIN,
-                           "UKINS", objCalc.GetPriceWithTax(decUKIN, decRITU, 0, gintIn端数処理), "UKIN3", decUKIN,
+                           "BUMON", objBumon.mudtBUMON(0).mintCD, "UKIN", decUKIN,
+                           "UKINS", objCalc.GetPriceWithTax(decUKIN, decRITU, 0, gintIn端数処理),
                            "UKINS2", objCalc.GetPriceWithTax(decUKIN, decRITU2, 0, gintIn端数処理), "DKIN", decDKIN,
                            "DKINS", objCalc.GetPriceWithTax(decDKIN, decRITU, 0, gintIn端数処理))
             Catch ex As Exception
