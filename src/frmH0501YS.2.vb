@@ -403,7 +403,7 @@ Partial Public Class frmH0501YS
                     .mdec売価計 = CDec(Replace(lblTURkei.Text, ",", ""))
                     .mdec消費税 = CDec(Replace(lblTtax.Text, ",", ""))
                     .mdec伝票合計 = CDec(Replace(lblTotal.Text, ",", ""))
-                    .mdec小計値引 = CDec(Replace(txt小計値引.Text, ",", ""))
+                    .mdec小計値引 = CDec(fncCheck_CLng(txt小計値引.Text))
                     .mdec小計値引対象額 = fncCheck_CInt(lbl小計値引対象額.Text)
                 End With
                 objW.ShowDialog()

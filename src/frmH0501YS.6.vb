@@ -273,14 +273,14 @@ Partial Public Class frmH0501YS
         ' Commas are stripped before CDec, because the labels hold formatted amounts.
         Dim decShoukei As Decimal = CDec(Replace(lblTURkei.Text, ",", ""))
         Dim decShohizei As Decimal = CDec(Replace(lblTtax.Text, ",", ""))
-        Dim decNebiki As Decimal = CDec(Replace(txt小計値引.Text, ",", ""))
+        Dim decNebiki As Decimal = CDec(fncCheck_CLng(txt小計値引.Text))
         ' Total is subtotal plus tax minus subtotal discount. For example, 10,000 + 800 - 500
         ' shows "10,300". A zero result shows "0".
         lblTotal.Text = Format(decShoukei + decShohizei - decNebiki, "#,###,##0")
     End Sub
     Private Sub txt小計値引_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txt小計値引.Validating
         Dim decSyouhinTotal As Decimal = CDec(Replace(lbl小計値引対象額.Text, ",", ""))
-        Dim decNebiki As Decimal = CDec(Replace(txt小計値引.Text, ",", ""))
+        Dim decNebiki As Decimal = CDec(fncCheck_CLng(txt小計値引.Text))
 
         Dim strMsg As String = "小計値引対象商品の総額 " + decSyouhinTotal.ToString("#,##0") + " より大きな金額です。"
         ' A discount equal to the target amount is allowed. For example, with a target of

@@ -322,7 +322,7 @@ Partial Public Class frmH0501YS
         decDn = 0
 
         '割引符号
-        dec小計値引対象額 = CDec(Replace(txt小計値引.Text, ",", ""))
+        dec小計値引対象額 = CDec(fncCheck_CLng(txt小計値引.Text))
         intBiDate = fncCheck_CInt(txtDDate.Text)      '伝票日付
 
         'インボイス対応 - 消費税額（商品税額）

@@ -145,6 +145,9 @@ Public Class LineTests
             Dim dtbTax As DataTable = frm.subAdd売上合計_区分0(0, True)
             Assert.Equal({86D, 78D}, {"STax", "UTax"}.Select(Function(c) CDec(dtbTax.Select("TaxRate = 10")(0)(c))))
             Assert.Equal(859D, CDec(dtbTax.Select("TaxRate = 0")(0)("HTaxedAmount")))
+            Sql("INSERT INTO tanka (kaisya, tenpo, kyaku, jan, btanka1) VALUES (1, 1, 1001, 4901234567856, 700);")
+            EnterCell(frm, 3, "JAN", "4901234567856")       '非課税の顧客単価は税込も同じ
+            Assert.Equal(700D, gudtMeisai(4).decURKINS)
             Assert.Empty(Messages)
         End Using
     End Sub
