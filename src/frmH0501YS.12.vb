@@ -145,10 +145,12 @@ Partial Public Class frmH0501YS
                         End If
                         wkValue = wkValue.Replace(",", "")
                         ' Only the integer part counts, with commas removed, against the length of
-                        ' Maximum as text. The text is checked before the pressed key is added.
-                        ' Example: Maximum 999 gives a limit of 3, and "1,234.5" has 4 integer
-                        ' digits, so the key is refused.
-                        If Len(wkValue) > objCell.Maximum.ToString().Length Then
+                        ' Maximum as text. The text is checked before the pressed key is added, so
+                        ' a full-length value refuses the key unless part of it is selected.
+                        ' Example: Maximum 999 gives a limit of 3, and "123" has 3 integer digits,
+                        ' so a fourth digit is refused.
+                        If Len(wkValue) >= objCell.Maximum.ToString().Length AndAlso
+                           objctl.Controls.OfType(Of TextBoxBase)().All(Function(objTxt) objTxt.SelectionLength = 0) Then
                             e.Handled = True
                         End If
                     End If
