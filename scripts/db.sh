@@ -3,7 +3,11 @@
 # With a database name as $1, creates that database from the schema and the demo data when absent.
 set -euo pipefail
 cd "$(dirname "$0")/.."
-pg_lsclusters -h | grep -q online || pg_ctlcluster 15 main start
+if ! pg_lsclusters -h | grep -q online; then
+  # A lock left by a server that no longer runs (as after a snapshot restore) would stop the start.
+  rm -f /var/run/postgresql/.s.PGSQL.5432.lock /var/run/postgresql/.s.PGSQL.5432
+  pg_ctlcluster 15 main start
+fi
 for i in $(seq 1 30); do pg_isready -h 127.0.0.1 -q && break; sleep 1; done
 psql_su() { su postgres -c "psql -qtAX -v ON_ERROR_STOP=1 $*"; }
 [ "$(psql_su "-c \"select 1 from pg_roles where rolname='h0501ys'\"")" = 1 ] ||
