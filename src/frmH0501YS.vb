@@ -53,7 +53,7 @@ Partial Public Class frmH0501YS
         If glngMrsJAN <> 0 Then
             ofrm = New Frm商品売上履歴.mFrm商品売上履歴
             With ofrm
-                .CommDB = CType(gobjCommDB, clsCommDB.mclsCommDB)
+                .CommDB = gobjCommDB
                 .lngJAN = glngMrsJAN
                 .intSyohnTenpoLock = gintSyohnTenpoLock
                 .intSyoriTenpo = gintIni処理店舗
@@ -97,7 +97,7 @@ Partial Public Class frmH0501YS
 
         ofrm = New Frm顧客売上履歴.mFrm顧客売上履歴
         With ofrm
-            .CommDB = CType(gobjCommDB, clsCommDB.mclsCommDB)
+            .CommDB = gobjCommDB
             .lngCCD = lngCCD
             .intSyohnTenpoLock = gintSyohnTenpoLock
             .intSyoriTenpo = gintIni処理店舗

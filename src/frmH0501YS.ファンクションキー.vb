@@ -135,7 +135,7 @@ Partial Public Class frmH0501YS
 		subMF_Index_Get_その他名(gdtbBKKUBN, 40)
 
 		'プリンタチェック
-		lblPrinter.Text = fncCheckPrinter(CStr(mXml画面定義.XmlMyPrinter).Trim)
+		lblPrinter.Text = fncCheckPrinter(mXml画面定義.XmlMyPrinter.Trim)
 
         subTANTO_Get(False)
 
@@ -623,7 +623,7 @@ Partial Public Class frmH0501YS
 
                     subXml_画面定義_Read()  '最新の内容を読み込み
                     subXml_to_項目Data()    '画面定義を項目制御マスタへ
-                    lblPrinter.Text = fncCheckPrinter(CStr(mXml画面定義.XmlMyPrinter).Trim)
+                    lblPrinter.Text = fncCheckPrinter(mXml画面定義.XmlMyPrinter.Trim)
 
                     sub画面項目セット処理() '項目制御マスタに設定
 

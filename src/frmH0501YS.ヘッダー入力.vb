@@ -126,7 +126,7 @@ Partial Public Class frmH0501YS
         For i = 3 To 11
             ' fncCheck_CLng puts blank and 0 in the same case, so an entered 0 counts as
             ' missing.
-            If fncCheck_CLng(CStr(mctrlKey(i).Text)) = 0 Then '値が入っているか
+            If fncCheck_CLng(mctrlKey(i).Text) = 0 Then '値が入っているか
 
                 Select Case i
 
@@ -349,7 +349,7 @@ Partial Public Class frmH0501YS
             If 0 <= lngCDNO Then
                 txtTenpo.Text = lngCDNO.ToString
                 ' Focus moves on only when a code was picked. Otherwise it stays in the box.
-                SelectNextControl(CType(txtTenpo, Control), True, True, True, True)
+                SelectNextControl(txtTenpo, True, True, True, True)
             Else
                 'インクリメントサーチ
                 lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, fncCheck_CInt(txtTenpo.Text))
@@ -404,7 +404,7 @@ Partial Public Class frmH0501YS
             If 0 <= lngCDNO Then
                 txt客層.Text = lngCDNO.ToString
                 ' Focus moves on only when a code was picked.
-                SelectNextControl(CType(txt客層, Control), True, True, True, True)
+                SelectNextControl(txt客層, True, True, True, True)
             Else
                 'インクリメントサーチ
                 lbl客層NM.Text = fncGetNM_MyTable(gdtbKYAKUSOU, fncCheck_CInt(txt客層.Text))
@@ -437,7 +437,7 @@ Partial Public Class frmH0501YS
             If 0 <= lngCDNO Then
                 txtTanto.Text = lngCDNO.ToString
                 ' Focus moves on only when a code was picked.
-                SelectNextControl(CType(txtTanto, Control), True, True, True, True)
+                SelectNextControl(txtTanto, True, True, True, True)
             Else
                 'インクリメントサーチ
                 lblTantoNM.Text = fncGetNM_MyTable(gdtbTANTO, fncCheck_CInt(txtTanto.Text))
@@ -453,7 +453,7 @@ Partial Public Class frmH0501YS
     End Sub
     Private Sub cboTenpo_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTenpo.DropDownClosed
         cboTenpo.Width -= lblTenpoNM.Width
-        SelectNextControl(CType(txtTenpo, Control), True, True, True, True)
+        SelectNextControl(txtTenpo, True, True, True, True)
     End Sub
     Private Sub cboTenpo_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTenpo.SelectionChangeCommitted
         ' SelectedIndex is used as a row index into gdtbTENPO, so the combo items must be in
@@ -462,7 +462,7 @@ Partial Public Class frmH0501YS
         lblTenpoNM.Text = gdtbTENPO.Rows(cboTenpo.SelectedIndex).Item("NM").ToString
         ' While the list is open DropDownClosed moves the focus; moving it here first makes Mono
         ' close the list twice, so the width is taken back twice and the combo vanishes.
-        If Not cboTenpo.DroppedDown Then SelectNextControl(CType(txtTenpo, Control), True, True, True, True)
+        If Not cboTenpo.DroppedDown Then SelectNextControl(txtTenpo, True, True, True, True)
     End Sub
 
     Private Sub cbo客層_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo客層.DropDown
@@ -470,14 +470,14 @@ Partial Public Class frmH0501YS
     End Sub
     Private Sub cbo客層_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo客層.DropDownClosed
         cbo客層.Width -= lbl客層NM.Width
-        SelectNextControl(CType(txt客層, Control), True, True, True, True)
+        SelectNextControl(txt客層, True, True, True, True)
     End Sub
     Private Sub cbo客層_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbo客層.SelectionChangeCommitted
         ' SelectedIndex is used as a row index into gdtbKYAKUSOU, so the items must match the
         ' table order.
         txt客層.Text = gdtbKYAKUSOU.Rows(cbo客層.SelectedIndex).Item("CD").ToString
         lbl客層NM.Text = gdtbKYAKUSOU.Rows(cbo客層.SelectedIndex).Item("NM").ToString
-        If Not cbo客層.DroppedDown Then SelectNextControl(CType(txt客層, Control), True, True, True, True)
+        If Not cbo客層.DroppedDown Then SelectNextControl(txt客層, True, True, True, True)
     End Sub
 
     Private Sub cboTanto_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTanto.DropDown
@@ -485,27 +485,27 @@ Partial Public Class frmH0501YS
     End Sub
     Private Sub cboTanto_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTanto.DropDownClosed
         cboTanto.Width -= lblTantoNM.Width
-        SelectNextControl(CType(txtTanto, Control), True, True, True, True)
+        SelectNextControl(txtTanto, True, True, True, True)
     End Sub
     Private Sub cboTanto_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTanto.SelectionChangeCommitted
         ' SelectedIndex is used as a row index into gdtbTANTO, so the items must match the
         ' table order.
         txtTanto.Text = gdtbTANTO.Rows(cboTanto.SelectedIndex).Item("CD").ToString
         lblTantoNM.Text = gdtbTANTO.Rows(cboTanto.SelectedIndex).Item("NM").ToString
-        If Not cboTanto.DroppedDown Then SelectNextControl(CType(txtTanto, Control), True, True, True, True)
+        If Not cboTanto.DroppedDown Then SelectNextControl(txtTanto, True, True, True, True)
     End Sub
 
     Private Sub txtDDate_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDDate.DoubleClick
         ' Focus moves on only when the calendar returns True.
-        If subShowCalendar(sender, Me) Then SelectNextControl(CType(txtDDate, Control), True, True, True, True)
+        If subShowCalendar(sender, Me) Then SelectNextControl(txtDDate, True, True, True, True)
     End Sub
     Private Sub lblDDate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblDDate.Click
-        If subShowCalendar(txtDDate, Me) Then SelectNextControl(CType(txtDDate, Control), True, True, True, True)
+        If subShowCalendar(txtDDate, Me) Then SelectNextControl(txtDDate, True, True, True, True)
     End Sub
     Private Sub txtDDate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtDDate.KeyDown
         If e.KeyCode = Keys.Home Then
             If subShowCalendar(sender, Me) Then
-                SelectNextControl(CType(txtDDate, Control), True, True, True, True)
+                SelectNextControl(txtDDate, True, True, True, True)
             End If
         End If
     End Sub

@@ -545,19 +545,19 @@ Partial Public Class frmH0501YS
         With Me
             ' Key fields are locked once a slip is loaded. ChangeKeyValue checks them against
             ' mudtReadKey, which is saved below.
-            CType(.txt受注SEQ, Control).Enabled = False
+            .txt受注SEQ.Enabled = False
             .cboKUBUN.Enabled = False
-            CType(.txtTenpo, Control).Enabled = False
+            .txtTenpo.Enabled = False
             .cboTenpo.Enabled = False               '###2009/05/27
 
             If genmMode = 処理Mode.削除 Or gblnUpdateHedda = False Then
-                CType(.txt顧客, Control).Enabled = False
+                .txt顧客.Enabled = False
             End If
-            CType(.txtDDate, Control).Enabled = False
-            CType(.txtDenp, Control).Enabled = False
-            CType(.txtRegi, Control).Enabled = False
+            .txtDDate.Enabled = False
+            .txtDenp.Enabled = False
+            .txtRegi.Enabled = False
 
-            CType(.txt小計値引, Control).Enabled = True
+            .txt小計値引.Enabled = True
 
         End With
 

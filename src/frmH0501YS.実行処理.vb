@@ -229,7 +229,7 @@ Partial Public Class frmH0501YS
             Return False
         End If
         ' A blank discount box counts as 0.
-        Dim dtb合計 As DataTable = subAdd売上合計_区分0(CDec(fncCheck_CLng(CType(Me.txt小計値引, TextBox).Text)), blnFunc12)
+        Dim dtb合計 As DataTable = subAdd売上合計_区分0(CDec(fncCheck_CLng(Me.txt小計値引.Text)), blnFunc12)
         Dim 画面行 As Integer
 
         ' With blnFunc12, one payment row is added at screen row gintFunc12 for the whole total,
@@ -306,7 +306,7 @@ Partial Public Class frmH0501YS
 
         With gobjURTZ
             .mintTNMTNO = gintIni端末
-            .mlngTANTO = CLng(CType(txtTanto, TextBox).Text)
+            .mlngTANTO = CLng(txtTanto.Text)
             .mintKaisya = gintIni会社
             .mstrPGMID = gstrPGMID
             ' The Max values are upper indexes, one less than the counts.
@@ -321,7 +321,7 @@ Partial Public Class frmH0501YS
 
             Case modH0501YS.処理Mode.新規
                 blnFnReturn = gobjURTZ.FncURTZ_Insert_Syori()
-                strMsg = "伝票番号 :   " + CType(txtDenp, TextBox).Text + " を新規登録しました。"
+                strMsg = "伝票番号 :   " + txtDenp.Text + " を新規登録しました。"
 
             Case modH0501YS.処理Mode.変更
                 ' Only when the header was edited and the key or date changed is the slip moved by
@@ -364,16 +364,16 @@ Partial Public Class frmH0501YS
                 Else
                     blnFnReturn = gobjURTZ.FncURTZ_Update_Syori()
                 End If
-                strMsg = "伝票番号 :   " + CType(txtDenp, TextBox).Text + " を変更登録しました。"
+                strMsg = "伝票番号 :   " + txtDenp.Text + " を変更登録しました。"
 
             Case modH0501YS.処理Mode.削除
                 blnFnReturn = gobjURTZ.FncURTZ_Delete_Syori()
-                strMsg = "伝票番号 :   " + CType(txtDenp, TextBox).Text + " を削除しました。"
+                strMsg = "伝票番号 :   " + txtDenp.Text + " を削除しました。"
 
         End Select
 
         If blnFnReturn Then
-            If fncCheck_CInt(CType(Me.txt受注SEQ, TextBox).Text) <> 0 Then
+            If fncCheck_CInt(Me.txt受注SEQ.Text) <> 0 Then
 
                 ' Order lines run in their own transaction on mcnnMate after the slip is saved. A
                 ' failure rolls back only the order updates, and the slip stays saved.
@@ -444,7 +444,7 @@ Partial Public Class frmH0501YS
             End If
 
         Else
-            strMsg = "伝票番号 :   " + CType(txtDenp, TextBox).Text + " の登録(削除)に失敗しました。"
+            strMsg = "伝票番号 :   " + txtDenp.Text + " の登録(削除)に失敗しました。"
             MessageBox.Show(strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
             CntFP.mcntFPstrMsg = ""

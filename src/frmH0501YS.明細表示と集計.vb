@@ -542,7 +542,7 @@ Partial Public Class frmH0501YS
                 End If
 
                 '客層
-                gudtMeisai(intLine1).intKYKSO = CDec(fncCheck_CInt(txt客層.Text))
+                gudtMeisai(intLine1).intKYKSO = fncCheck_CInt(txt客層.Text)
 
                 '店員
                 gudtMeisai(intLine1).lngTANTO = fncCheck_CLng(txtTanto.Text)

@@ -271,11 +271,11 @@ Partial Public Class frmH0501YS
         ' Cursor order type 1 takes the amount and discount cells out of the Tab and Enter path
         ' through a line.
         If gintCursorOrderType = 1 Then
-            DirectCast(template.Row, GrapeCity.Win.MultiRow.Section)("URKIN").TabStop = False
-            DirectCast(template.Row, GrapeCity.Win.MultiRow.Section)("WARIBIKI").TabStop = False
+            template.Row("URKIN").TabStop = False
+            template.Row("WARIBIKI").TabStop = False
         Else
-            DirectCast(template.Row, GrapeCity.Win.MultiRow.Section)("URKIN").TabStop = True
-            DirectCast(template.Row, GrapeCity.Win.MultiRow.Section)("WARIBIKI").TabStop = True
+            template.Row("URKIN").TabStop = True
+            template.Row("WARIBIKI").TabStop = True
         End If
         ' The changed TabStop values reach the grid only when the template is assigned again.
         mrsMeisai.Template = template

@@ -539,7 +539,7 @@ Partial Public Class frmH0501YS
             .gintInTenpo = fncCheck_CInt(Me.txtTenpo.Text)
             ' Shown modally with this form as owner. If the dialog is not closed with OK, the
             ' function ends without a Return and yields Nothing.
-            If .ShowDialog(CType(Me, IWin32Window)) = Windows.Forms.DialogResult.OK Then
+            If .ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 Return .SyohnCd
             End If
         End With

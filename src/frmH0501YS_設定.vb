@@ -96,7 +96,7 @@ Public Class frmH0501YS_設定
         For Each strPrinter In System.Drawing.Printing.PrinterSettings.InstalledPrinters
             cbo印刷.Items.Add(strPrinter)
         Next
-        strPrinter = CStr(gudt項目Data(0).strName).Trim
+        strPrinter = gudt項目Data(0).strName.Trim
         If strPrinter <> "" AndAlso Not cbo印刷.Items.Contains(strPrinter) Then cbo印刷.Items.Insert(0, strPrinter)
         cbo印刷.SelectedItem = IIf(strPrinter = "", Nothing, strPrinter)
 

@@ -118,7 +118,7 @@ Namespace GrapeCity.Win.MultiRow
             End If
             If Not mobjStyle.ForeColor.IsEmpty Then cellStyle.ForeColor = mobjStyle.ForeColor
             If mobjStyle.Font IsNot Nothing Then cellStyle.Font = mobjStyle.Font
-            If mobjStyle.TextAlign <> MultiRowContentAlignment.NotSet Then cellStyle.Alignment = CType(CInt(mobjStyle.TextAlign), DataGridViewContentAlignment)
+            If mobjStyle.TextAlign <> MultiRowContentAlignment.NotSet Then cellStyle.Alignment = CType(mobjStyle.TextAlign, DataGridViewContentAlignment)
             cellStyle.WrapMode = DataGridViewTriState.False
             MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, cellState, objValue, fncText(rowIndex), errorText, cellStyle, advancedBorderStyle, paintParts)
         End Sub
