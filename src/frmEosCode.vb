@@ -54,7 +54,7 @@ Public Class frmEosCode
     '    機能：EOSコードに一致する商品を読む（店舗の行、無ければ店舗0の行）
     '    引数：intDel 0 = 削除済み商品を除く
     '    返値：一致件数（1件の時は gstrJan にJAN）
-    Public Function GetJanFromEosCode(ByVal lngEosCd As Object, ByVal intTenpo As Integer, ByVal intDel As Integer) As Integer
+    Public Function GetJanFromEosCode(ByVal objEosCd As Object, ByVal intTenpo As Integer, ByVal intDel As Integer) As Integer
         Dim strSQL As String
         If gintSyohnTenpoLock = 1 Then intTenpo = 0
 
@@ -70,7 +70,7 @@ Public Class frmEosCode
         Using cm As OracleCommand = gobjCommDB.mcnnMate.CreateCommand
             cm.CommandText = strSQL
             cm.Parameters.Add("KAISYA", gintIni会社)
-            cm.Parameters.Add("EOSCD", CLng(lngEosCd))
+            cm.Parameters.Add("EOSCD", CLng(objEosCd))
             cm.Parameters.Add("TENPO", intTenpo)
             cm.Parameters.Add("TENPO2", intTenpo)
             Call New OracleDataAdapter(cm).Fill(mdtbJan)

@@ -364,8 +364,8 @@ Partial Public Class frmH0501YS
         '---------------------
         Dim strPrint As String
         Dim strTAX As String
-        Dim lngE_Day As Integer
-        Dim lngS_Day As Integer
+        Dim intE_Day As Integer
+        Dim intS_Day As Integer
 		Select Case e
 			Case 1
 				Me.Close()
@@ -492,12 +492,12 @@ Partial Public Class frmH0501YS
                 '印刷処理
 
                 'SQL 作成
-                lngE_Day = Format(Today.AddMonths(3), "yyyyMMdd")
-                lngS_Day = Format(Today.AddMonths(-1), "yyyyMMdd")
+                intE_Day = Format(Today.AddMonths(3), "yyyyMMdd")
+                intS_Day = Format(Today.AddMonths(-1), "yyyyMMdd")
 
                 If genmMode = 処理Mode.新規 Then
-                    strPrint = fncMakePrintSQL(lngS_Day, lngE_Day)
-                    strTAX = fncMakePrintTaxSQL(lngS_Day, lngE_Day) '2016/07/26 消費税計算関連追加
+                    strPrint = fncMakePrintSQL(intS_Day, intE_Day)
+                    strTAX = fncMakePrintTaxSQL(intS_Day, intE_Day) '2016/07/26 消費税計算関連追加
                 Else
                     If mrsMeisai.RowCount < 1 Then
                         Dim strEMsg As String
@@ -514,7 +514,7 @@ Partial Public Class frmH0501YS
                 If fncPrint(strPrint, strTAX) And genmMode = 処理Mode.新規 Then   '印刷実行
                     '印刷フラグ  1 に更新
                     '2013/01/22
-                    fncUpdatePrintFlg(lngS_Day, lngE_Day)
+                    fncUpdatePrintFlg(intS_Day, intE_Day)
                 End If
 
                 ' The cursor, progress bar and message are reset whether or not printing
@@ -526,14 +526,14 @@ Partial Public Class frmH0501YS
                 CntFP.cntsubFP_Disp(5)              '2011/05/13 
                 subSetFocus_KeyControl()
             Case 11
-                Dim objFrm As DenpKey
-                objFrm = Nothing
+                Dim jytzKey As DenpKey
+                jytzKey = Nothing
 
                 '検索ボタン
-                If fnc検索_FrmDENP_GET(objFrm) Then
+                If fnc検索_FrmDENP_GET(jytzKey) Then
                     If genmMode = 処理Mode.新規 Then
                         '受注伝票　情報取得
-                        If fncGet_1受注伝票(objFrm) Then   '読込
+                        If fncGet_1受注伝票(jytzKey) Then   '読込
                             'データグリッドへ表示
                             '金額算出処理
                             subDisp_1受注伝票()
@@ -583,17 +583,17 @@ Partial Public Class frmH0501YS
                 If msgRet = Windows.Forms.DialogResult.Yes Then
 
 
-                    Dim strSD As Integer
-                    Dim strED As Integer
+                    Dim intSD As Integer
+                    Dim intED As Integer
 
 
                     ' Flags are changed for the past twelve months up to today.
-                    strED = Format(Today, "yyyyMMdd")
+                    intED = Format(Today, "yyyyMMdd")
 
-                    strSD = Format(Today.AddMonths(-12), "yyyyMMdd")
+                    intSD = Format(Today.AddMonths(-12), "yyyyMMdd")
 
 
-                    If fncUpdatePrintFlg(strSD, strED) Then
+                    If fncUpdatePrintFlg(intSD, intED) Then
                         CntFP.mcntFPstrMsg = " 伝票印刷対象データを対象外に変更しました"
                     Else
                         CntFP.mcntFPstrMsg = " 印刷済フラグの更新処理に失敗しました"
@@ -674,25 +674,25 @@ Partial Public Class frmH0501YS
 
             Case 10
                 If mrsMeisai.CurrentRow Is Nothing Then Exit Sub
-                Dim lngRowIndex As Integer = mrsMeisai.CurrentRow.Index
+                Dim intRowIndex As Integer = mrsMeisai.CurrentRow.Index
 
                 'マスタを保持していない場合切り替えは行わない。
-                If gudtMeisaiMemo(lngRowIndex + 1).TaxInfo2 Is Nothing Then Exit Sub
+                If gudtMeisaiMemo(intRowIndex + 1).TaxInfo2 Is Nothing Then Exit Sub
 
                 CntFP.btn10.Focus() '外す前に次のコントロールをセットする
 
                 '内税外税フラグをトグル
-                gudtMeisaiMemo(lngRowIndex + 1).TaxSwitchFlag =
-                    Not gudtMeisaiMemo(lngRowIndex + 1).TaxSwitchFlag
+                gudtMeisaiMemo(intRowIndex + 1).TaxSwitchFlag =
+                    Not gudtMeisaiMemo(intRowIndex + 1).TaxSwitchFlag
                 '消費税情報を入れ替える
-                Dim TanTemp As clsTAXMF.TaxInfo = gudtMeisaiMemo(lngRowIndex + 1).TaxInfo2
-                gudtMeisaiMemo(lngRowIndex + 1).TaxInfo2 = gudtMeisaiMemo(lngRowIndex + 1).TaxInfo1
-                gudtMeisaiMemo(lngRowIndex + 1).TaxInfo1 = TanTemp
+                Dim objTaxTemp As clsTAXMF.TaxInfo = gudtMeisaiMemo(intRowIndex + 1).TaxInfo2
+                gudtMeisaiMemo(intRowIndex + 1).TaxInfo2 = gudtMeisaiMemo(intRowIndex + 1).TaxInfo1
+                gudtMeisaiMemo(intRowIndex + 1).TaxInfo1 = objTaxTemp
 
-                With gudtMeisai(lngRowIndex + 1)
-                    .intTAXNO = TanTemp.CD
-                    .decTAXRATE = TanTemp.RITU
-                    .intTAXSWITCHFLAG = If(gudtMeisaiMemo(lngRowIndex + 1).TaxSwitchFlag, 1, 0)
+                With gudtMeisai(intRowIndex + 1)
+                    .intTAXNO = objTaxTemp.CD
+                    .decTAXRATE = objTaxTemp.RITU
+                    .intTAXSWITCHFLAG = If(gudtMeisaiMemo(intRowIndex + 1).TaxSwitchFlag, 1, 0)
 
                     Dim decTemp As Decimal
 
@@ -700,23 +700,23 @@ Partial Public Class frmH0501YS
                     ' prices when tax is included). Lines without one re-run the entered HKIN
                     ' value.
                     If .lngJAN > 0 Then
-                        If gudtMeisaiMemo(lngRowIndex + 1).TaxSwitchFlag = True Then
+                        If gudtMeisaiMemo(intRowIndex + 1).TaxSwitchFlag = True Then
                             '内税の場合、内税換算後単価をセット
-                            .decUKIN = gudtMeisaiMemo(lngRowIndex + 1).syohn.mdecUKIN_K2
-                            .decUKINS = gudtMeisaiMemo(lngRowIndex + 1).syohn.mdecUKINS_K2
+                            .decUKIN = gudtMeisaiMemo(intRowIndex + 1).syohn.mdecUKIN_K2
+                            .decUKINS = gudtMeisaiMemo(intRowIndex + 1).syohn.mdecUKINS_K2
                         Else
-                            .decUKIN = gudtMeisaiMemo(lngRowIndex + 1).syohn.mdecUKIN
-                            .decUKINS = gudtMeisaiMemo(lngRowIndex + 1).syohn.mdecUKINS
+                            .decUKIN = gudtMeisaiMemo(intRowIndex + 1).syohn.mdecUKIN
+                            .decUKINS = gudtMeisaiMemo(intRowIndex + 1).syohn.mdecUKINS
                         End If
                         ' Rounded to whole yen by the configured rule, e.g. unit price 108 ×
                         ' quantity 3 = 324.
                         .decUKEI = fncRound(.decUKIN * .decKOSU, 0, gintRound売価)
                         .decUKEIS = fncRound(.decUKINS * .decKOSU, 0, gintRound売価)
                     Else
-                        decTemp = mrsMeisai(lngRowIndex, "HKIN").Value
+                        decTemp = mrsMeisai(intRowIndex, "HKIN").Value
                         .decUKIN = 0
                         .decUKINS = 0
-                        fncCell_HKIN(lngRowIndex, decTemp)
+                        fncCell_HKIN(intRowIndex, decTemp)
 
                     End If
 
@@ -724,12 +724,12 @@ Partial Public Class frmH0501YS
                     ' a plain integer string with no separators, e.g. 123.6 becomes "124".
                     .decURKIN = 0
                     .decURKINS = 0
-                    decTemp = mrsMeisai(lngRowIndex, "URKIN").Value
-                    fncCheckSet_URKIN(decTemp.ToString("#0"), lngRowIndex)
+                    decTemp = mrsMeisai(intRowIndex, "URKIN").Value
+                    fncCheckSet_URKIN(decTemp.ToString("#0"), intRowIndex)
 
-                    mrsMeisai(lngRowIndex, "TAX").Value = fncGetTaxName(.intTAXKUBN, .decTAXRATE)
+                    mrsMeisai(intRowIndex, "TAX").Value = fncGetTaxName(.intTAXKUBN, .decTAXRATE)
 
-                    subDisp_MeisaiArray(lngRowIndex)
+                    subDisp_MeisaiArray(intRowIndex)
 
                     ' Totals must be recalculated after the line changes, or the footer keeps the
                     ' old tax.

@@ -512,8 +512,8 @@ Partial Public Class frmH0501YS
 
     Private Sub mrsMeisai_CellContentClick(ByVal sender As Object, ByVal e As GrapeCity.Win.MultiRow.CellEventArgs) Handles mrsMeisai.CellContentClick
         Dim i行 As Integer = e.RowIndex
-        Dim str行 As String = e.CellName
-        If str行 = "chkDelete" Then
+        Dim strCellName As String = e.CellName
+        If strCellName = "chkDelete" Then
             ' The delete mark is toggled both in the grid cell and in gudtMeisai. Because the
             ' grid rows start at 0 and gudtMeisai starts at 1, grid row 0 is gudtMeisai(1).
             If CInt(mrsMeisai(i行, "chkDelete").Value) = 0 Then

@@ -19,7 +19,7 @@ Partial Public Class frmH0501YS
     ''' </summary>
     Private Sub ReSetURKEI(udtGoukei As clsURTZ.ClsURTZ.Data_T)
 
-        Dim decKEI As Decimal = udtGoukei.DecDATA1
+        Dim decTaxRate As Decimal = udtGoukei.DecDATA1
         Dim intTaxNo As Integer = CInt(udtGoukei.DecDATA2)
         Dim decGankin As Decimal = udtGoukei.DecDATA4
         Dim decTen As Decimal = udtGoukei.DecDATA6
@@ -44,7 +44,7 @@ Partial Public Class frmH0501YS
                     If .intTAXKUBN = 1 _
                     AndAlso .intchkDelete = 0 _
                     AndAlso .intTAXNO = intTaxNo _
-                    AndAlso .decTAXRATE = decKEI Then
+                    AndAlso .decTAXRATE = decTaxRate Then
                         sum += .decURKES - .decURKEN
                         '売上金額をアレイに格納
                         arrChk(idx) = .decURKEN
@@ -103,7 +103,7 @@ Partial Public Class frmH0501YS
                     If .intTAXKUBN = 0 _
                     AndAlso .intchkDelete = 0 _
                     AndAlso .intTAXNO = intTaxNo _
-                    AndAlso .decTAXRATE = decKEI Then
+                    AndAlso .decTAXRATE = decTaxRate Then
                         sum += .decURKES - .decURKEN
 
                         '売上金額をアレイに格納
@@ -238,12 +238,12 @@ Partial Public Class frmH0501YS
 
             ' Subtracting the base from GetPriceWithTax, which rounds by gint端数処理, leaves only the
             ' tax.
-            Dim deTu As Decimal = tax.GetPriceWithTax(decSTaxedAmount _
+            Dim decTax As Decimal = tax.GetPriceWithTax(decSTaxedAmount _
                                                     , decTaxRate _
                                                     , 0 _
                                                     , gint端数処理) _
                                   - decSTaxedAmount
-            decUrkeiZei += deTu
+            decUrkeiZei += decTax
         Next
 
         ' 各行の消費税をdecUrkeiZeiに加算し、消費税の総数にする
@@ -336,10 +336,10 @@ Partial Public Class frmH0501YS
 
         '小計毎の値引き額の合計
         Dim intLoop As Integer
-        Dim lngNEBIKI As Decimal
-        Dim lngNEBIKIS As Decimal
-        Dim lngBaraKEI As Decimal
-        Dim lngBaraKEIS As Decimal
+        Dim decNEBIKI As Decimal
+        Dim decNEBIKIS As Decimal
+        Dim decBaraKEI As Decimal
+        Dim decBaraKEIS As Decimal
         Dim decURkenKEI As Decimal = 0
         Dim decURkesKEI As Decimal = 0
         Dim intSetIdx As Integer = 0
@@ -358,23 +358,23 @@ Partial Public Class frmH0501YS
                 If .intMKUBN = 1 AndAlso .intchkDelete = 0 AndAlso .decKOSU <> 0 Then
                     '各現品の再設定    売価、按分率、値引き額再計算
                     '１行の現品が複数の時
-                    lngBaraKEI = 0
-                    lngBaraKEIS = 0
+                    decBaraKEI = 0
+                    decBaraKEIS = 0
 
                     For i As Integer = 0 To gobjURTZ.mudtMB.Length - 1
                         If .intLine = gobjURTZ.mudtMB(i).intLine Then
-                            lngBaraKEI += gobjURTZ.mudtMB(i).decURKEN
-                            lngBaraKEIS += gobjURTZ.mudtMB(i).decURKES
+                            decBaraKEI += gobjURTZ.mudtMB(i).decURKEN
+                            decBaraKEIS += gobjURTZ.mudtMB(i).decURKES
                         End If
                     Next
 
                     '鑑賞の増減数
-                    lngNEBIKI = lngBaraKEI - .decURKEN
-                    lngNEBIKIS = lngBaraKEIS - .decURKES
+                    decNEBIKI = decBaraKEI - .decURKEN
+                    decNEBIKIS = decBaraKEIS - .decURKES
 
                     ' With no gap in either column, the breakdowns already agree and are left as
                     ' they are.
-                    If lngNEBIKI = 0 And lngNEBIKIS = 0 Then Continue For
+                    If decNEBIKI = 0 And decNEBIKIS = 0 Then Continue For
                     '按分済みの値引き額
                     decURkenKEI = 0
                     decURkesKEI = 0
@@ -386,18 +386,18 @@ Partial Public Class frmH0501YS
                             udtMB = gobjURTZ.mudtMB(i)
                             With udtMB
                                 '値引き内税
-                                If lngNEBIKI <> 0 AndAlso lngBaraKEI <> 0 Then
+                                If decNEBIKI <> 0 AndAlso decBaraKEI <> 0 Then
                                     ' Example: breakdowns 600 and 400 (total 1000) against a line
                                     ' amount of 900 give a gap of 100, shared as 60 and 40. Int
                                     ' rounds down, so the shares can fall short of the gap.
-                                    .decNEBK = Int(lngNEBIKI * .decURKEN / lngBaraKEI)
+                                    .decNEBK = Int(decNEBIKI * .decURKEN / decBaraKEI)
                                     .decURKEN -= .decNEBK
                                     .intNKUBN = 1
                                     decURkenKEI += .decNEBK
                                 End If
                                 '値引き外税
-                                If lngNEBIKIS <> 0 AndAlso lngBaraKEIS <> 0 Then
-                                    .decNEBKS = Int(lngNEBIKIS * .decURKES / lngBaraKEIS)
+                                If decNEBIKIS <> 0 AndAlso decBaraKEIS <> 0 Then
+                                    .decNEBKS = Int(decNEBIKIS * .decURKES / decBaraKEIS)
                                     .decURKES -= .decNEBKS
                                     .intNKUBN = 1
                                     decURkesKEI += .decNEBKS
@@ -415,19 +415,19 @@ Partial Public Class frmH0501YS
                             End With
                         End If
                     Next
-                    ' Adding the remainder makes the spread discounts total exactly lngNEBIKI.
-                    If decURkenKEI <> lngNEBIKI Then
+                    ' Adding the remainder makes the spread discounts total exactly decNEBIKI.
+                    If decURkenKEI <> decNEBIKI Then
                         '按分の端数を売価の最も大きい現品で調整する
                         With gobjURTZ.mudtMB(intSetIdx)
-                            .decNEBK += lngNEBIKI - decURkenKEI
-                            .decURKEN -= lngNEBIKI - decURkenKEI
+                            .decNEBK += decNEBIKI - decURkenKEI
+                            .decURKEN -= decNEBIKI - decURkenKEI
                         End With
                     End If
-                    If decURkesKEI <> lngNEBIKIS Then
+                    If decURkesKEI <> decNEBIKIS Then
                         '按分の端数を売価の最も大きい現品で調整する
                         With gobjURTZ.mudtMB(intSetIdx)
-                            .decNEBKS += lngNEBIKIS - decURkesKEI
-                            .decURKES -= lngNEBIKIS - decURkesKEI
+                            .decNEBKS += decNEBIKIS - decURkesKEI
+                            .decURKES -= decNEBIKIS - decURkesKEI
                         End With
                     End If
                 End If

@@ -124,29 +124,29 @@ Partial Public Class frmH0501YS
 	Public Function subAdd売上合計_区分0(ByVal dec小計値引額 As Decimal, ByVal blnFlg初期化 As Boolean) As DataTable
 		Dim cntROW As Integer
 
-		Dim dec返品額 As Decimal
-		Dim dec値引額 As Decimal
+		Dim decSTaxedAmount As Decimal
+		Dim decUTaxedAmount As Decimal
 
-		Dim dec返品額内税 As Decimal
+		Dim decHTaxedAmount As Decimal
 		Dim wTotal_STax As Decimal
 		Dim wTotal_UTax As Decimal
 
-		Dim dec端数 As Decimal
+		Dim dec印刷 As Decimal
 
 		cntROW = 0
-		dec返品額 = 0
-		dec値引額 = 0
-		dec返品額内税 = 0
+		decSTaxedAmount = 0
+		decUTaxedAmount = 0
+		decHTaxedAmount = 0
 		wTotal_STax = 0
 		wTotal_UTax = 0
-		dec端数 = 0
+		dec印刷 = 0
 
 		Dim dt2 As DataTable = CreateUrtzt101DataTable()
 		Dim dt1 As DataTable = CreateUrtzt101DataTable()
 
 		' DecDATA13 is 1 only when printing is checked and the print mode is below 10.
 		If chkPrint.Checked AndAlso gintPrintMode < 10 Then
-			dec端数 = 1
+			dec印刷 = 1
 		End If
 
 		Dim wDataRow_Goukei1 As DataRow
@@ -199,15 +199,15 @@ Partial Public Class frmH0501YS
 					' header totals DecDATA7 to DecDATA9 follow the same split.
 					Select Case .intTAXKUBN
 						Case 0
-							dec返品額 += .decURKEN
+							decSTaxedAmount += .decURKEN
 							wDataRow_Goukei1("STaxedAmount") = CDec(wDataRow_Goukei1("STaxedAmount")) + .decURKEN
 							wDataRow_Goukei2("STaxedAmount") = CDec(wDataRow_Goukei2("STaxedAmount")) + .decURKEN
 						Case 1
-							dec値引額 += .decURKES
+							decUTaxedAmount += .decURKES
 							wDataRow_Goukei1("UTaxedAmount") = CDec(wDataRow_Goukei1("UTaxedAmount")) + .decURKES
 							wDataRow_Goukei2("UTaxedAmount") = CDec(wDataRow_Goukei2("UTaxedAmount")) + .decURKES
 						Case 2
-							dec返品額内税 += .decURKEN
+							decHTaxedAmount += .decURKEN
 							wDataRow_Goukei1("HTaxedAmount") = CDec(wDataRow_Goukei1("HTaxedAmount")) + .decURKEN
 							wDataRow_Goukei2("HTaxedAmount") = CDec(wDataRow_Goukei2("HTaxedAmount")) + .decURKEN
 						Case Else : Continue For
@@ -326,13 +326,13 @@ Partial Public Class frmH0501YS
 			.DecDATA4 += -1 * dec小計値引額
 			.DecDATA5 = IIf(0 < dec小計値引額, gint小計値引区分, 0) '値引区分
 			.DecDATA6 = -1 * dec小計値引額
-			.DecDATA7 = dec返品額
-			.DecDATA8 = dec値引額
-			.DecDATA9 = dec返品額内税
+			.DecDATA7 = decSTaxedAmount
+			.DecDATA8 = decUTaxedAmount
+			.DecDATA9 = decHTaxedAmount
 			.DecDATA10 = wTotal_STax
 			.DecDATA11 = wTotal_UTax
 			.DecDATA12 = 0
-			.DecDATA13 = dec端数
+			.DecDATA13 = dec印刷
 			.strMEMO1 = txtBiko.Text                  '備考
 			.strMEMO2 = " " '最大消費税率
 		End With
@@ -403,11 +403,11 @@ Partial Public Class frmH0501YS
 
 		Dim decHKEI_DKIN As Decimal
 		Dim decHKEI_UKIN As Decimal
-		Dim decHKEI_UKINS As Decimal
+		Dim decHKEI_DKINS As Decimal
 
 		decHKEI_DKIN = 0
 		decHKEI_UKIN = 0
-		decHKEI_UKINS = 0
+		decHKEI_DKINS = 0
 
 		With gobjBumon
 
@@ -443,21 +443,21 @@ Partial Public Class frmH0501YS
 						decHKEI_DKIN = decDKEI
 
 						Dim obj As New cls共通.mclsTAX
-						decHKEI_UKINS = obj.GetPriceWithTax(decHKEI_DKIN, gudtMeisai(intIndex).decTAXRATE_D, 0, gint端数処理)
+						decHKEI_DKINS = obj.GetPriceWithTax(decHKEI_DKIN, gudtMeisai(intIndex).decTAXRATE_D, 0, gint端数処理)
 
 					Case 1
-						decHKEI_UKINS = decDKEI
+						decHKEI_DKINS = decDKEI
 
 						Dim obj As New cls共通.mclsTAX
-						decHKEI_DKIN = obj.GetPriceWithoutTax(decHKEI_UKINS, gudtMeisai(intIndex).decTAXRATE_D, 0, gint端数処理)
+						decHKEI_DKIN = obj.GetPriceWithoutTax(decHKEI_DKINS, gudtMeisai(intIndex).decTAXRATE_D, 0, gint端数処理)
 
 					Case 2
-						decHKEI_UKINS = decDKEI
+						decHKEI_DKINS = decDKEI
 						decHKEI_DKIN = decDKEI
 				End Select
 
 				gudtMeisai(intIndex).decDKIN = decHKEI_DKIN
-				gudtMeisai(intIndex).decDKINS = decHKEI_UKINS
+				gudtMeisai(intIndex).decDKINS = decHKEI_DKINS
 
 				gudtMeisai(intIndex).decDKEI = fncRound(gudtMeisai(intIndex).decDKIN * gudtMeisai(intIndex).decKOSU, 0, gintRound原価)
 				gudtMeisai(intIndex).decDKEIS = fncRound(gudtMeisai(intIndex).decDKINS * gudtMeisai(intIndex).decKOSU, 0, gintRound原価)

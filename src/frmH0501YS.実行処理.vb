@@ -93,7 +93,7 @@ Partial Public Class frmH0501YS
     '    返値：なし
     Private Sub subTANTO_Get(ByVal blnCheck As Boolean)
         Dim blnEXIST As Boolean
-        Dim intCol As Integer = -14
+        Dim intMaster As Integer = -14
 
         ' The error flag stays set unless subTANTO_OK clears it.
         mblnERR_On = True
@@ -125,14 +125,14 @@ Partial Public Class frmH0501YS
                             Dim strMsg As String = "パスワードが違います。担当者入力できません"
                             MessageBox.Show(strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             mblnERR_On = True
-                            Call fnc検索ByMasterGet(intCol, Nothing)
+                            Call fnc検索ByMasterGet(intMaster, Nothing)
                         End If
                     End If
                 End If
             Else
                 CntHP.mcntHP_NAME(9) = gstrMsg担当者未登録
                 mblnERR_On = True
-                Call fnc検索ByMasterGet(intCol, Nothing)
+                Call fnc検索ByMasterGet(intMaster, Nothing)
             End If
 
 
@@ -159,7 +159,7 @@ Partial Public Class frmH0501YS
     '    返値：Boolean  正常終了 [ TRUE  ]
     '                   エラー   [ False ]
     Private Function fnc実行処理(ByVal enmMode As modH0501YS.処理Mode) As Boolean
-        Dim lexStart As DialogResult
+        Dim msgRet As DialogResult
         Dim strMsg As String = ""
         Dim strMode As String = ""
 
@@ -198,8 +198,8 @@ Partial Public Class frmH0501YS
 
             strMsg = strMode + "を実行してもいよろしいですか？　"
 
-            lexStart = MessageBox.Show(strMsg, "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-            If lexStart = Windows.Forms.DialogResult.No Then Return False
+            msgRet = MessageBox.Show(strMsg, "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            If msgRet = Windows.Forms.DialogResult.No Then Return False
         End If
 
         Return fncDbWrite(enmMode, True)

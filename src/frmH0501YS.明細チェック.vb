@@ -13,8 +13,8 @@ Partial Public Class frmH0501YS
     ''' </summary>
     Private Sub EditingControl_KeyDown(sender As Object, e As KeyEventArgs)
 
-        Dim lngJAN As Object
-        Dim objAe As frmEosCode
+        Dim objEosCd As Object
+        Dim objEosCode As frmEosCode
         Dim intResult As Integer
         Dim strMsg As String
 
@@ -33,20 +33,20 @@ Partial Public Class frmH0501YS
             Case Keys.OemPlus, Keys.Add
                 '＋キー
                 If mrsMeisai.CurrentCell.Name = "JAN" Then
-                    lngJAN = CType(sender, GrapeCity.Win.MultiRow.NumericUpDownEditingControl).Value
+                    objEosCd = CType(sender, GrapeCity.Win.MultiRow.NumericUpDownEditingControl).Value
                     ' Zero or empty input leaves the key to the control.
-                    If 0 < CLng(lngJAN) Then
+                    If 0 < CLng(objEosCd) Then
                         'EOSコード伝票入力からJANコードを取得
-                        objAe = New frmEosCode
+                        objEosCode = New frmEosCode
                         intResult = 0
                         ' Result 1 means one match, already in gstrJan. Result 0 means no match.
                         ' Any other result needs the dialog, and only a Yes answer there takes the
                         ' JAN.
-                        intResult = objAe.GetJanFromEosCode(lngJAN, fncCheck_CInt(txtTenpo.Text), 0)
+                        intResult = objEosCode.GetJanFromEosCode(objEosCd, fncCheck_CInt(txtTenpo.Text), 0)
                         If intResult = 1 Then
 
                             'JANコードを設定
-                            CType(sender, GrapeCity.Win.MultiRow.NumericUpDownEditingControl).Value = objAe.gstrJan
+                            CType(sender, GrapeCity.Win.MultiRow.NumericUpDownEditingControl).Value = objEosCode.gstrJan
 
                             'Upd-S 2013/04/22
                             mblnEOS = True
@@ -67,9 +67,9 @@ Partial Public Class frmH0501YS
                             e.Handled = True
 
                         Else
-                            If objAe.ShowDialog() = System.Windows.Forms.DialogResult.Yes Then
+                            If objEosCode.ShowDialog() = System.Windows.Forms.DialogResult.Yes Then
                                 'JANコードを設定
-                                CType(sender, GrapeCity.Win.MultiRow.NumericUpDownEditingControl).Value = objAe.gstrJan
+                                CType(sender, GrapeCity.Win.MultiRow.NumericUpDownEditingControl).Value = objEosCode.gstrJan
 
                                 'Upd-S 2013/04/22
                                 mblnEOS = True
@@ -82,7 +82,7 @@ Partial Public Class frmH0501YS
                             End If
 
                         End If
-                        objAe.Dispose()
+                        objEosCode.Dispose()
 
                     End If
 
@@ -157,7 +157,7 @@ Partial Public Class frmH0501YS
         Dim objSYOHN As frmSYOHN_SELECT.mFrmSYOHN_SELECT
         Dim objSYCATA_Get As FrmSyCata_Get.mfrmSyCata_Get
         Dim intRtn As Integer
-        Dim lngJAN As Integer
+        Dim intID As Integer
 
         intCell = Me.mrsMeisai.CurrentCell.CellIndex
         If intCell = Template_H0501YS1.CATALOG.CellIndex Then
@@ -195,8 +195,8 @@ Partial Public Class frmH0501YS
 
         ElseIf intCell = Template_H0501YS1.BUMON.CellIndex Then
             'Add S 2013/4/23
-            lngJAN = 5
-            intRtn = fnc検索ByMasterGet(lngJAN, Nothing)
+            intID = 5
+            intRtn = fnc検索ByMasterGet(intID, Nothing)
 
             If 0 <= intRtn Then
                 CType(sender, GrapeCity.Win.MultiRow.NumericUpDownEditingControl).Value = CDec(intRtn)
@@ -542,18 +542,18 @@ Partial Public Class frmH0501YS
                     Return True
                 End If
                 Dim decValue_Ritu As Decimal
-                Dim decValue_Hkin As Decimal
+                Dim decValue_URKIN As Decimal
                 Dim decValue_Tekia As Decimal
 
                 decValue_Tekia = CDec(Me.mrsMeisai(intMRow, "TEIKA").Value)
                 ' Sale amount equals list price * rate / 100, rounded to whole units by gint端数処理.
                 ' A list price of 1980 at 75 gives 1485.
-                decValue_Hkin = (decValue_Tekia * decWork) / 100
-                decValue_Hkin = fncRound(decValue_Hkin, 0, gint端数処理)
+                decValue_URKIN = (decValue_Tekia * decWork) / 100
+                decValue_URKIN = fncRound(decValue_URKIN, 0, gint端数処理)
 
 
                 ' A rate change feeds the sale amount (URKIN), not HKIN.
-                If fncCell_URKIN(intMRow, decValue_Hkin) = True Then
+                If fncCell_URKIN(intMRow, decValue_URKIN) = True Then
                     If gudtMeisai(intMRow + 1).intTAXKUBN = 1 Then
                         '内掛
                         If gudtMeisai(intMRow + 1).decUKEIS <> 0 Then

@@ -286,12 +286,12 @@ Partial Public Class frmH0501YS
     ''' </summary>
     ''' <param name="intI"></param>
     ''' <param name="lbl項目名"></param>
-    ''' <param name="NnsTxt"></param>
+    ''' <param name="ctrl項目"></param>
     ''' <remarks></remarks>
     Private Sub subSet画面項目属性 _
         (ByVal intI As Integer _
         , ByVal lbl項目名 As Label _
-        , ByVal NnsTxt As System.Windows.Forms.Control _
+        , ByVal ctrl項目 As System.Windows.Forms.Control _
         , Optional ByVal lblコメント As System.Windows.Forms.Label = Nothing _
         )
 
@@ -300,7 +300,7 @@ Partial Public Class frmH0501YS
         If Not lbl項目名 Is Nothing Then
             lbl項目名.Visible = False
         End If
-        NnsTxt.Visible = False
+        ctrl項目.Visible = False
         If Not lblコメント Is Nothing Then
             lblコメント.Visible = False
         End If
@@ -310,14 +310,14 @@ Partial Public Class frmH0501YS
                 If Not lbl項目名 Is Nothing Then
                     lbl項目名.Visible = True
                 End If
-                NnsTxt.Visible = True
+                ctrl項目.Visible = True
                 If Not lbl項目名 Is Nothing Then
                     lbl項目名.Text = Trim$(.strName)
                 End If
-                NnsTxt.TabIndex = .intIndex
+                ctrl項目.TabIndex = .intIndex
                 ' intTabStop is an Integer turned into a Boolean here, so 0 removes the box from
                 ' the tab order and any other value keeps it.
-                NnsTxt.TabStop = .intTabStop
+                ctrl項目.TabStop = .intTabStop
                 If Not lblコメント Is Nothing Then
                     lblコメント.Visible = True
                 End If
