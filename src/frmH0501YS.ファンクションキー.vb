@@ -759,17 +759,17 @@ Partial Public Class frmH0501YS
 
         '-----------------------------------------
         '項目情報作成
-        mXml画面定義.Xml区分 = fncMake1Line(gudt項目Data(1))
-        mXml画面定義.Xml納品書印刷 = fncMake1Line(gudt項目Data(2))
-        mXml画面定義.Xml予約番号 = fncMake1Line(gudt項目Data(3))
-        mXml画面定義.Xml店舗 = fncMake1Line(gudt項目Data(4))
-        mXml画面定義.Xml顧客 = fncMake1Line(gudt項目Data(5))
-        mXml画面定義.Xml客層 = fncMake1Line(gudt項目Data(6))
-        mXml画面定義.Xml担当者 = fncMake1Line(gudt項目Data(7))
-        mXml画面定義.Xml備考 = fncMake1Line(gudt項目Data(8))
-        mXml画面定義.Xmlレジ番号 = fncMake1Line(gudt項目Data(9))
-        mXml画面定義.Xml売上日付 = fncMake1Line(gudt項目Data(10))
-        mXml画面定義.Xml伝票番号 = fncMake1Line(gudt項目Data(11))
+        mXml画面定義.Xml区分 = fncMake1Line(gudt項目Data(KeyCtrl.区分))
+        mXml画面定義.Xml納品書印刷 = fncMake1Line(gudt項目Data(KeyCtrl.納品書印刷))
+        mXml画面定義.Xml予約番号 = fncMake1Line(gudt項目Data(KeyCtrl.予約番号))
+        mXml画面定義.Xml店舗 = fncMake1Line(gudt項目Data(KeyCtrl.店舗))
+        mXml画面定義.Xml顧客 = fncMake1Line(gudt項目Data(KeyCtrl.顧客))
+        mXml画面定義.Xml客層 = fncMake1Line(gudt項目Data(KeyCtrl.客層))
+        mXml画面定義.Xml担当者 = fncMake1Line(gudt項目Data(KeyCtrl.担当者))
+        mXml画面定義.Xml備考 = fncMake1Line(gudt項目Data(KeyCtrl.備考))
+        mXml画面定義.Xmlレジ番号 = fncMake1Line(gudt項目Data(KeyCtrl.レジ番号))
+        mXml画面定義.Xml売上日付 = fncMake1Line(gudt項目Data(KeyCtrl.売上日付))
+        mXml画面定義.Xml伝票番号 = fncMake1Line(gudt項目Data(KeyCtrl.伝票番号))
 
         mXml画面定義.XmlMyPrinter = gudt項目Data(0).strName
         mXml画面定義.Xmlカーソル移動順 = gintCursorOrderType

@@ -19,44 +19,44 @@ Partial Public Class frmH0501YS
         Dim i As Integer
         Dim lngValue As Long
 
-        For i = 3 To 11
+        For i = KeyCtrl.予約番号 To KeyCtrl.伝票番号
             ' Exit For leaves i on the offending index, so the Focus call below lands on that
             ' control. Indexes 3 and 8 set no message, so they may be empty.
             If mctrlKey(i).Text = "" Then '値が入っているか
 
                 Select Case i
 
-                    Case 3
+                    Case KeyCtrl.予約番号
                         '売上区分
 
-                    Case 4
+                    Case KeyCtrl.店舗
                         strMsg = "店舗番号の入力がありません"
                         Exit For
 
-                    Case 5
+                    Case KeyCtrl.顧客
                         strMsg = "得意先の入力がありません"
                         Exit For
 
-                    Case 6
+                    Case KeyCtrl.客層
                         strMsg = "客層の入力がありません"
                         Exit For
 
-                    Case 7
+                    Case KeyCtrl.担当者
                         strMsg = "担当者の入力がありません"
                         Exit For
 
-                    Case 8
+                    Case KeyCtrl.備考
                         'チェックボックス
 
-                    Case 9
+                    Case KeyCtrl.レジ番号
                         strMsg = "レジ番号の入力がありません"
                         Exit For
 
-                    Case 10
+                    Case KeyCtrl.売上日付
                         strMsg = "売上日付の入力がありません"
                         Exit For
 
-                    Case 11
+                    Case KeyCtrl.伝票番号
                         strMsg = "伝票番号の入力がありません"
                         Exit For
 
@@ -74,7 +74,7 @@ Partial Public Class frmH0501YS
         ' segment, staff.
         If fncGetNM_MyTable(gdtbTENPO, CInt(txtTenpo.Text)) = "未登録" Then
             strMsg = "店舗番号の登録がありません"
-            i = 4
+            i = KeyCtrl.店舗
         End If
         lngValue = CLng(txt顧客.Text)
         ' The company is set on gobjKmf before the code lookup.
@@ -84,7 +84,7 @@ Partial Public Class frmH0501YS
         If strMsg = "" AndAlso 0 < lngValue Then
             If Not gobjKmf.fncGetByCCD(lngValue) Then
                 strMsg = "得意先コードの登録がありません"
-                i = 5
+                i = KeyCtrl.顧客
             End If
         End If
 
@@ -94,14 +94,14 @@ Partial Public Class frmH0501YS
         If (strMsg = "") AndAlso (0 < lngValue) Then
             If fncGetNM_MyTable(gdtbKYAKUSOU, lngValue) = "未登録" Then
                 strMsg = "客層コードの登録がありません"
-                i = 6
+                i = KeyCtrl.客層
             End If
         End If
 
         lngValue = fncCheck_CLng(txtTanto.Text)
         If strMsg = "" AndAlso fncGetNM_MyTable(gdtbTANTO, CInt(txtTanto.Text)) = "未登録" Then
             strMsg = "担当者番号の登録がありません"
-            i = 7
+            i = KeyCtrl.担当者
         End If
 
         If strMsg <> "" Then
@@ -111,7 +111,7 @@ Partial Public Class frmH0501YS
         End If
 
         ' A slip number of 0 returns False with no message.
-        If CInt(mctrlKey(11).Text.Trim) = 0 Then Return False
+        If CInt(mctrlKey(KeyCtrl.伝票番号).Text.Trim) = 0 Then Return False
         Return True
     End Function
 
@@ -123,38 +123,38 @@ Partial Public Class frmH0501YS
         Dim strMsg As String = ""
         Dim i As Integer
 
-        For i = 3 To 11
+        For i = KeyCtrl.予約番号 To KeyCtrl.伝票番号
             ' fncCheck_CLng puts blank and 0 in the same case, so an entered 0 counts as
             ' missing.
             If fncCheck_CLng(mctrlKey(i).Text) = 0 Then '値が入っているか
 
                 Select Case i
 
-                    Case 3
+                    Case KeyCtrl.予約番号
                         '売上区分
 
-                    Case 4
+                    Case KeyCtrl.店舗
                         strMsg = "店舗番号の入力がありません"
                         Exit For
 
-                    Case 5
+                    Case KeyCtrl.顧客
 
-                    Case 6
+                    Case KeyCtrl.客層
 
-                    Case 7
+                    Case KeyCtrl.担当者
 
-                    Case 8
+                    Case KeyCtrl.備考
                         'チェックボックス
 
-                    Case 9
+                    Case KeyCtrl.レジ番号
                         strMsg = "レジ番号の入力がありません"
                         Exit For
 
-                    Case 10
+                    Case KeyCtrl.売上日付
                         strMsg = "売上日付の入力がありません"
                         Exit For
 
-                    Case 11
+                    Case KeyCtrl.伝票番号
                         strMsg = "伝票番号の入力がありません"
                         Exit For
 
@@ -178,20 +178,20 @@ Partial Public Class frmH0501YS
     Private Sub subInit_KeyControl(ByVal bln初期化 As Boolean)
         Dim i As Integer
 
-        For i = 1 To 11
+        For i = KeyCtrl.区分 To KeyCtrl.伝票番号
             If 0 < gudt項目Data(i).intInit Or bln初期化 Then
                 ' mblnChk_Cancel stays True while the controls are written, and goes back to
                 ' False only after the loop.
                 mblnChk_Cancel = True
                 Select Case i
-                    Case 1
+                    Case KeyCtrl.区分
                         cboKUBUN.SelectedIndex = CInt(gudt項目Data(i).strNewSet)
-                    Case 2
+                    Case KeyCtrl.納品書印刷
                         ' The print box is checked only when the default says so and the box
                         ' is visible.
                         chkPrint.Checked = (CBool(gudt項目Data(i).strNewSet) AndAlso _
                         chkPrint.Visible)
-                    Case 4
+                    Case KeyCtrl.店舗
                         ' When gintIni処理店舗 equals 99999, the store comes from gintIni店舗
                         ' instead.
                         If gintIni処理店舗 <> 99999 Then
@@ -201,7 +201,7 @@ Partial Public Class frmH0501YS
                             mctrlKey(i).Text = gintIni店舗.ToString
                             lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, gintIni店舗)
                         End If
-                    Case 5
+                    Case KeyCtrl.顧客
                         mctrlKey(i).Text = gudt項目Data(i).strNewSet
                         lbl顧客NM.Text = ""
                         '中抜け時は区分設定を後で変更するため上書きしない
@@ -212,14 +212,14 @@ Partial Public Class frmH0501YS
                         lblBKKUBN.Text = String.Empty
                         lblBKKUBNNM.Text = String.Empty
 
-                    Case 6
+                    Case KeyCtrl.客層
                         mctrlKey(i).Text = gudt項目Data(i).strNewSet
                         lbl客層NM.Text = ""
-                    Case 7
+                    Case KeyCtrl.担当者
                         mctrlKey(i).Text = glngIni担当者.ToString
                         lblTantoNM.Text = fncGetNM_MyTable(gdtbTANTO, glngIni担当者)
 
-                    Case 10
+                    Case KeyCtrl.売上日付
                         ' A blank or 0 default leaves the date empty. Any other number fills
                         ' in today's date as yyyy/MM/dd.
                         If Trim(gudt項目Data(i).strNewSet) = "" OrElse _
@@ -245,14 +245,14 @@ Partial Public Class frmH0501YS
         Dim i As Integer
 
         mblnChk_Cancel = True
-        For i = 1 To 11
+        For i = KeyCtrl.区分 To KeyCtrl.伝票番号
             If 0 < gudt項目Data(i).intFocus Then
                 mctrlKey(i).Focus()
                 mblnChk_Cancel = False
                 Exit Sub
             End If
         Next
-        mctrlKey(1).Focus()
+        mctrlKey(KeyCtrl.区分).Focus()
         mblnChk_Cancel = False
     End Sub
 

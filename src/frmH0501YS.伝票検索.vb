@@ -568,7 +568,7 @@ Partial Public Class frmH0501YS
         If genmMode = 処理Mode.変更 Then
             ' In change mode the print box follows setting 2 and is only ticked while it is
             ' visible.
-            chkPrint.Checked = CType(gudt項目Data(2).strNewSet, Boolean) And chkPrint.Visible
+            chkPrint.Checked = CType(gudt項目Data(KeyCtrl.納品書印刷).strNewSet, Boolean) And chkPrint.Visible
             mrsMeisai.Focus()
 
             '削除の時

@@ -182,47 +182,47 @@ Partial Public Class frmH0501YS
 
         '区分
         strData = Split(mXml画面定義.Xml区分, ",")
-        Call sub各項目定義変換処理(strData, 1)
+        Call sub各項目定義変換処理(strData, KeyCtrl.区分)
 
         '納品書印刷
         strData = Split(mXml画面定義.Xml納品書印刷, ",")
-        Call sub各項目定義変換処理(strData, 2)
+        Call sub各項目定義変換処理(strData, KeyCtrl.納品書印刷)
 
         '予約番号
         strData = Split(mXml画面定義.Xml予約番号, ",")
-        Call sub各項目定義変換処理(strData, 3)
+        Call sub各項目定義変換処理(strData, KeyCtrl.予約番号)
 
         '店舗
         strData = Split(mXml画面定義.Xml店舗, ",")
-        Call sub各項目定義変換処理(strData, 4)
+        Call sub各項目定義変換処理(strData, KeyCtrl.店舗)
 
         '顧客
         strData = Split(mXml画面定義.Xml顧客, ",")
-        Call sub各項目定義変換処理(strData, 5)
+        Call sub各項目定義変換処理(strData, KeyCtrl.顧客)
 
         '客層
         strData = Split(mXml画面定義.Xml客層, ",")
-        Call sub各項目定義変換処理(strData, 6)
+        Call sub各項目定義変換処理(strData, KeyCtrl.客層)
 
         '担当者
         strData = Split(mXml画面定義.Xml担当者, ",")
-        Call sub各項目定義変換処理(strData, 7)
+        Call sub各項目定義変換処理(strData, KeyCtrl.担当者)
 
         '備考
         strData = Split(mXml画面定義.Xml備考, ",")
-        Call sub各項目定義変換処理(strData, 8)
+        Call sub各項目定義変換処理(strData, KeyCtrl.備考)
 
         '画面上のレジ番号
         strData = Split(mXml画面定義.Xmlレジ番号, ",")
-        Call sub各項目定義変換処理(strData, 9)
+        Call sub各項目定義変換処理(strData, KeyCtrl.レジ番号)
 
         '売上日付
         strData = Split(mXml画面定義.Xml売上日付, ",")
-        Call sub各項目定義変換処理(strData, 10)
+        Call sub各項目定義変換処理(strData, KeyCtrl.売上日付)
 
         '伝票番号
         strData = Split(mXml画面定義.Xml伝票番号, ",")
-        Call sub各項目定義変換処理(strData, 11)
+        Call sub各項目定義変換処理(strData, KeyCtrl.伝票番号)
 
         gintCursorOrderType = mXml画面定義.Xmlカーソル移動順
 
@@ -253,18 +253,18 @@ Partial Public Class frmH0501YS
     ''' <remarks></remarks>
     Private Sub sub画面項目セット処理()
         With Me
-            Call subSet画面項目属性(1, .lbl区分, .cboKUBUN)
+            Call subSet画面項目属性(KeyCtrl.区分, .lbl区分, .cboKUBUN)
             ' The print check box has no caption label.
-            Call subSet画面項目属性(2, Nothing, .chkPrint)
-            Call subSet画面項目属性(3, .lbl受注SEQ, .txt受注SEQ)
-            Call subSet画面項目属性(4, .lblTenpoCD, .txtTenpo, .lblTenpoNM)
-            Call subSet画面項目属性(5, .lbl顧客CCD, .txt顧客, .lbl顧客NM)
-            Call subSet画面項目属性(6, .lbl客層CD, .txt客層, .lbl客層NM)
-            Call subSet画面項目属性(7, .lblTantoCD, .txtTanto, .lblTantoNM)
-            Call subSet画面項目属性(8, .lblBiko, .txtBiko)
-            Call subSet画面項目属性(9, .lblRegi, .txtRegi)
-            Call subSet画面項目属性(10, .lblDDate, .txtDDate)
-            Call subSet画面項目属性(11, .lblDenp, .txtDenp)
+            Call subSet画面項目属性(KeyCtrl.納品書印刷, Nothing, .chkPrint)
+            Call subSet画面項目属性(KeyCtrl.予約番号, .lbl受注SEQ, .txt受注SEQ)
+            Call subSet画面項目属性(KeyCtrl.店舗, .lblTenpoCD, .txtTenpo, .lblTenpoNM)
+            Call subSet画面項目属性(KeyCtrl.顧客, .lbl顧客CCD, .txt顧客, .lbl顧客NM)
+            Call subSet画面項目属性(KeyCtrl.客層, .lbl客層CD, .txt客層, .lbl客層NM)
+            Call subSet画面項目属性(KeyCtrl.担当者, .lblTantoCD, .txtTanto, .lblTantoNM)
+            Call subSet画面項目属性(KeyCtrl.備考, .lblBiko, .txtBiko)
+            Call subSet画面項目属性(KeyCtrl.レジ番号, .lblRegi, .txtRegi)
+            Call subSet画面項目属性(KeyCtrl.売上日付, .lblDDate, .txtDDate)
+            Call subSet画面項目属性(KeyCtrl.伝票番号, .lblDenp, .txtDenp)
         End With
 
         Dim template As GrapeCity.Win.MultiRow.Template = mrsMeisai.Template

@@ -160,11 +160,11 @@ Public Class frmH0501YS_設定
     Private Function fnc新規設定値Check(ByVal intI As Integer, ByVal strValue As String) As String
         Dim blnOK As Boolean = True
         Select Case intI
-            Case 1      '区分：選択番号
+            Case KeyCtrl.区分          '選択番号
                 blnOK = IsNumeric(strValue)
-            Case 2      '納品書印刷：True/False（0/1）
+            Case KeyCtrl.納品書印刷    'True/False（0/1）
                 blnOK = IsNumeric(strValue) OrElse Boolean.TryParse(strValue, False)
-            Case 10     '売上日付：空白・0 = 日付なし、それ以外 = 当日
+            Case KeyCtrl.売上日付      '空白・0 = 日付なし、それ以外 = 当日
                 blnOK = (strValue = "") OrElse IsNumeric(strValue)
         End Select
         Return IIf(blnOK, "", C_項目(intI) & "の新規設定値が正しくありません。")
