@@ -17,7 +17,6 @@ Partial Public Class frmH0501YS
     '----------------------------------------------------------------------
     ' プロパティ定義
     '----------------------------------------------------------------------
-    Dim mint総合計額 As Integer = 0
     Dim mblnDoubleAction As Boolean = False     'ダブルアクション防止
 
     Dim mblnModeASP As Boolean = False
@@ -111,9 +110,7 @@ Partial Public Class frmH0501YS
 		strRet = fncInitDB()
 		' A non-empty return is an error message; the program ends after it is shown.
 		If strRet <> "" Then
-			Dim strMsg As String
-			strMsg = strRet
-			MessageBox.Show(strMsg, "確認", MessageBoxButtons.OK, _
+			MessageBox.Show(strRet, "確認", MessageBoxButtons.OK, _
 				MessageBoxIcon.Exclamation)
 			End
 		End If

@@ -98,7 +98,6 @@ Partial Public Class frmH0501YS
             End If
         End If
 
-        lngValue = fncCheck_CLng(txtTanto.Text)
         If strMsg = "" AndAlso fncGetNM_MyTable(gdtbTANTO, CInt(txtTanto.Text)) = "未登録" Then
             strMsg = "担当者番号の登録がありません"
             i = KeyCtrl.担当者
@@ -361,9 +360,7 @@ Partial Public Class frmH0501YS
     Private Sub txt顧客_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txt顧客.KeyDown
         Dim lngCDNO As Long
         Dim intNO As Integer
-        Dim blnKokyaku As Boolean
         If e.KeyCode = Keys.Home Then
-            blnKokyaku = True
             intNO = 22 : lngCDNO = fnc検索ByMasterGet(intNO, lbl顧客NM)
             ' On a negative result the code is left unchanged.
             If 0 <= lngCDNO Then txt顧客.Text = lngCDNO.ToString
@@ -372,9 +369,7 @@ Partial Public Class frmH0501YS
     Private Sub txt顧客_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt顧客.DoubleClick, lbl顧客CCD.Click
         Dim lngCDNO As Long
         Dim intNO As Integer
-        Dim blnKokyaku As Boolean
         If txt顧客.Enabled Then
-            blnKokyaku = True
             intNO = 22 : lngCDNO = fnc検索ByMasterGet(intNO, lbl顧客NM)
             If 0 <= lngCDNO Then txt顧客.Text = lngCDNO.ToString
         End If

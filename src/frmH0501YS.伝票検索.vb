@@ -159,9 +159,7 @@ Partial Public Class frmH0501YS
         Dim tax As cls共通.mclsTAX
         Dim decUrkei As Decimal = 0     '返品金額の総数
         Dim decUrkeiZei As Decimal = 0 '返品金額の総数
-        Dim decGoukei As Decimal = 0     '返品金額の総数
         Dim decSVal_m As Decimal = 0 '小計値引きの各明細金額
-        Dim intNDATE As Integer = fncCheck_CInt(txtDDate.Text)
         Dim lastMr As Integer = 0
 
         Dim dtTaxInput As DataTable
@@ -195,7 +193,6 @@ Partial Public Class frmH0501YS
             If gudtMeisai(intLop).intHINKUBN2 > 0 Then
                 '商品区分２が「＞０」の行
                 If gudtMeisai(intLop).intTAXKUBN = 0 Then
-                    decGoukei += gudtMeisai(intLop).decURKEN
                     drTaxKei("STaxedAmount") = CDec(drTaxKei("STaxedAmount")) + gudtMeisai(intLop).decURKEN
                 End If
             Else
@@ -215,7 +212,6 @@ Partial Public Class frmH0501YS
                 lastMr = intLop
                 lastDr = drTaxKei
                 If gudtMeisai(intLop).intTAXKUBN = 0 Then
-                    decGoukei += gudtMeisai(intLop).decURKEN - decSVal_m
                     drTaxKei("STaxedAmount") = CDec(drTaxKei("STaxedAmount")) + (gudtMeisai(intLop).decURKEN - decSVal_m)
                 End If
             End If
@@ -223,7 +219,6 @@ Partial Public Class frmH0501YS
         ' The amount lost to rounding down (100 - 33 - 33 - 33 = 1 in the example) is taken off
         ' the last line that got a share, and only when that line is intTAXKUBN 0.
         If lastMr > 0 AndAlso gudtMeisai(lastMr).intTAXKUBN = 0 Then
-            decGoukei = decGoukei - (dec小計値引額 - decUrkei)
             If lastDr IsNot Nothing Then
                 lastDr("STaxedAmount") = CDec(lastDr("STaxedAmount")) - (dec小計値引額 - decUrkei)
             End If
@@ -344,7 +339,6 @@ Partial Public Class frmH0501YS
         Dim decURkesKEI As Decimal = 0
         Dim intSetIdx As Integer = 0
         Dim decWork As Decimal = 0
-        Dim intIdx As Integer
         Dim udtMB As clsURTZ.ClsURTZ.Data_M
 
 
@@ -352,9 +346,8 @@ Partial Public Class frmH0501YS
         ' total of its mudtMB breakdowns and the line's current amounts is the discount to spread
         ' back onto those breakdowns.
         For intLoop = 1 To mrsMeisai.RowCount - 1
-            intIdx = intLoop
             'コメント行は見ない
-            With gudtMeisai(intIdx)
+            With gudtMeisai(intLoop)
                 If .intMKUBN = 1 AndAlso .intchkDelete = 0 AndAlso .decKOSU <> 0 Then
                     '各現品の再設定    売価、按分率、値引き額再計算
                     '１行の現品が複数の時
@@ -463,8 +456,6 @@ Partial Public Class frmH0501YS
 
     Private Sub sub表示_1伝票()
 
-        Dim idx As Integer
-        Dim strMsg As String = ""
 
         gintReadMax = gobjURTZ.mintM_Raed_Max
         ' Five spare slots beyond the read count. mudtM is then copied from index 0, so record

@@ -42,7 +42,6 @@ Partial Public Class frmH0501YS
     Private Function CheckDenpByFullKey() As Integer
 
         Dim strSQL As String = ""
-        Dim intFULLCNT As Integer = 0                       '伝票単位に在った明細の数
 
 
         ' Stays 0 if the reader returns no row. -1 is only set on an exception, so callers must
@@ -243,7 +242,6 @@ Partial Public Class frmH0501YS
     'Return: none
     '********************************************************************************
     Private Sub subDisp_1受注伝票()
-        Dim strMSG As String = ""
 
         '2012-05-29 伝票オブジェクトを受注伝票用のオブジェクトから共通処理用の画面表示用に変換
         subToMeisaiFromObjJYTZM(gobjJYTZM, gobjJYTZM.mintM_Raed_Max)

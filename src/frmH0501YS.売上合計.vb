@@ -10,13 +10,11 @@ Partial Public Class frmH0501YS
 	Private Function fncAdd売上バラ(udtM As clsURTZ.ClsURTZ.Data_M, ByRef lstBara As List(Of clsURTZ.ClsURTZ.Data_M)) As Integer
 		Dim blnRet As Boolean
 		Dim intCNT As Integer
-		Dim intCNT2 As Integer
 		Dim udtBara As clsURTZ.ClsURTZ.Data_M
 		Dim intRET As Integer
 
 		udtBara = New clsURTZ.ClsURTZ.Data_M
 		intCNT = 0
-		intCNT2 = 0
 
 		With gobjSETMF
 			.mintKaisya = gintIni会社
@@ -402,11 +400,9 @@ Partial Public Class frmH0501YS
 		intBumon = gudtMeisai(intIndex).intBUMON
 
 		Dim decHKEI_DKIN As Decimal
-		Dim decHKEI_UKIN As Decimal
 		Dim decHKEI_DKINS As Decimal
 
 		decHKEI_DKIN = 0
-		decHKEI_UKIN = 0
 		decHKEI_DKINS = 0
 
 		With gobjBumon

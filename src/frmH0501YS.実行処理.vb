@@ -208,7 +208,6 @@ Partial Public Class frmH0501YS
     Private Function fncDbWrite(ByVal enmMode As modH0501YS.処理Mode, ByVal blnFunc12 As Boolean) As Boolean
         Dim blnFnReturn As Boolean
         Dim strMsg As String = ""
-        Dim strJoken As String = ""
 
         Me.Cursor = Cursors.WaitCursor
 
@@ -301,7 +300,6 @@ Partial Public Class frmH0501YS
         Call ReSetBara()
 
         gobjURTZ.mudtM = gudtMeisai
-        ReDim gobjURTZ.mudtT(gudtGoukei.Length)
         gobjURTZ.mudtT = gudtGoukei
 
         With gobjURTZ
@@ -487,7 +485,6 @@ Partial Public Class frmH0501YS
         Dim rptObj As rptNorretra
         Dim dttb消税額 As DataTable
         Dim strMsg As String = ""
-        Dim strJoken As String = ""
 
         Me.Cursor = Cursors.WaitCursor
 

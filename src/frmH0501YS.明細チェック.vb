@@ -18,11 +18,9 @@ Partial Public Class frmH0501YS
         Dim intResult As Integer
         Dim strMsg As String
 
-        Dim intMRow As Integer
         If Me.mrsMeisai.CurrentRow Is Nothing Then
             Return
         End If
-        intMRow = Me.mrsMeisai.CurrentRow.Index
 
         Dim objSYCATA_Get As FrmSyCata_Get.mfrmSyCata_Get
 
@@ -38,7 +36,6 @@ Partial Public Class frmH0501YS
                     If 0 < CLng(objEosCd) Then
                         'EOSコード伝票入力からJANコードを取得
                         objEosCode = New frmEosCode
-                        intResult = 0
                         ' Result 1 means one match, already in gstrJan. Result 0 means no match.
                         ' Any other result needs the dialog, and only a Yes answer there takes the
                         ' JAN.

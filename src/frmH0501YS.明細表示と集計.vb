@@ -220,8 +220,6 @@ Partial Public Class frmH0501YS
 
     Private Sub sub表示HeddaKey(ByVal udtKey As clsURTZ.ClsURTZ.Data_Key, ByVal udtT As clsURTZ.ClsURTZ.Data_T)
         Dim blnRet As Boolean
-        Dim strTmp As String = ""
-        Dim strName As String = ""
         blnRet = True
         With Me
             .txtTenpo.Text = udtKey.intTENPO.ToString
@@ -431,30 +429,22 @@ Partial Public Class frmH0501YS
         Dim decSW As Decimal
         '割引符号
         Dim dec小計値引対象額 As Decimal
-        Dim decZako As Decimal
-        Dim decU課税対象額 As Decimal
         Dim decSwari As Decimal
         Dim dec小計値引額 As Decimal
 
-        Dim intBiDate As Integer      '伝票日付
 
         Dim intLine1 As Integer
         Dim intSIBI As Integer
         Dim i As Integer
         Dim intWrt1 As Integer = 0
-        i = 0
 
         Dim udtURTZ_SC_Bara As New List(Of clsURTZ.ClsURTZ.Data_M)
-        Dim udtURTZ_SC_SOUKOU As New List(Of clsURTZ.ClsURTZ.Data_T)
 
         dec小計値引額 = CDec(fncCheck_CInt(txt小計値引.Text))
         dec小計値引対象額 = CDec(fncCheck_CInt(lbl小計値引対象額.Text))
         decSwari = 0
         decSW = 0
         'インボイス対応
-        decU課税対象額 = 0
-        decZako = 0
-        intBiDate = fncCheck_CInt(txtDDate.Text)       '伝票日付
         decSswari = 0
 
         With gobjURTZ
@@ -564,7 +554,6 @@ Partial Public Class frmH0501YS
                 gudtMeisai(intLine1).intHINKUBN2 = 0
             Next
 
-            ReDim gobjURTZ.mudtM(gudtMeisai.Length)
             'バラ
             ReDim gobjURTZ.mudtMB(udtURTZ_SC_Bara.Count)
 
