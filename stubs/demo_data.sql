@@ -1,8 +1,7 @@
 -- Stand-in server data for the start command: demo rows for company 1 (loaded after src/DB/schema.sql).
--- Each part appends its own rows in a section headed by its part's name.
 
 -- ==========================================================================================
--- Oracle helper: company 1, store 1, staff 1, customer groups, department, products, customer, tax
+-- H0501YS: company 1, store 1, staff 1, customer groups, department, products, customer, tax
 -- ==========================================================================================
 
 -- 店舗

@@ -1,5 +1,5 @@
 ''' <summary>
-''' 2. 伝票ヘッダー：顧客・客層・日付・伝票番号（空白 Enter で採番）から明細を開く
+''' 伝票ヘッダー：顧客・客層・日付・伝票番号（空白 Enter で採番）から明細を開く
 ''' </summary>
 <Collection("画面")>
 Public Class HeaderTests

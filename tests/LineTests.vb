@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports GrapeCity.Win.MultiRow
 
 ''' <summary>
-''' 3. 明細入力：JAN（顧客単価・掛率・商品マスタ）、部門行、数量、合計と税率別の税
+''' 明細入力：JAN（顧客単価・掛率・商品マスタ）、部門行、数量、合計と税率別の税
 ''' </summary>
 <Collection("画面")>
 Public Class LineTests

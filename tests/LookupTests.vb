@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.MultiRow
 
 ''' <summary>
-''' 4. 検索（マスタ検索・EOSコード・商品検索・カレンダー）、14. 担当者変更、16. 売上履歴、17. 商品緊急登録
+''' 検索（マスタ検索・EOSコード・商品検索・カレンダー）、担当者変更、売上履歴、商品緊急登録
 ''' </summary>
 <Collection("画面")>
 Public Class LookupTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' 5～9. 伝票の登録（F12）・会計（F5）・変更（F7）・削除（F8）・キャンセル（F3）と、保存の規則
+''' 伝票の登録（F12）・会計（F5）・変更（F7）・削除（F8）・キャンセル（F3）と、保存の規則
 ''' </summary>
 <Collection("画面")>
 Public Class PersistTests

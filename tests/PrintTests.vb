@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' 11. F9 納品書印刷（新規：端末・店舗の未印刷分、変更：表示中の伝票）、12. Shift+F3 印刷クリア、5. F12 登録後の即印刷
+''' F9 納品書印刷（新規：端末・店舗の未印刷分、変更：表示中の伝票）、Shift+F3 印刷クリア、F12 登録後の即印刷
 ''' </summary>
 <Collection("画面")>
 Public Class PrintTests

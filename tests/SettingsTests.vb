@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' 1. 起動（担当者の確認・処理店舗固定）、9. F6 新規・F3 取消、15. Shift+F5 設定、18. F1 終了
+''' 起動（担当者の確認・処理店舗固定）、F6 新規・F3 取消、Shift+F5 設定、F1 終了
 ''' </summary>
 <Collection("画面")>
 Public Class SettingsTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' 1. 起動：DB 接続、設定の読込、ヘッダー・コンボ・担当者の確認
+''' 起動：DB 接続、設定の読込、ヘッダー・コンボ・担当者の確認
 ''' </summary>
 <Collection("画面")>
 Public Class StartTests

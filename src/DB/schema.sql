@@ -2,10 +2,10 @@
 -- Oracle SQL in the program is unquoted upper/mixed case, so names here are lower case.
 -- Codes integer (customer/staff/JAN codes bigint), amounts and quantities numeric,
 -- names varchar, dates integer yyyymmdd, times integer hhmmss. DELDATE <> 0 marks a deleted row.
--- Each table has its own block; other parts add columns/tables in a section headed by their part's name.
+-- Each table has its own block; the last sections add what the stand-ins in stubs/ (CommDB, Masters, Dialogs) use.
 
 -- ==========================================================================================
--- Oracle helper: tables and columns used by the given SQL and the form's structures
+-- H0501YS: tables and columns used by the screen's SQL and structures
 -- ==========================================================================================
 
 -- URTZT 売上トラン（伝票単位の集計行。DKUBN 0 = 合計行、101 = 税率別行、21.. = 付加金額行）
