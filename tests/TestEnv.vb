@@ -57,7 +57,7 @@ Public Module TestEnv
 
 #Region "設定"
     ''' <summary>共通設定ファイル（会社1・店舗1・端末5・担当者7）と画面定義を作業フォルダへ置く</summary>
-    Public Sub WriteSettings(Optional ByVal strExtra As String = "", Optional ByVal intPrintMode As Integer = 0)
+    Public Sub WriteSettings(Optional ByVal intPrintMode As Integer = 0)
         Directory.CreateDirectory(Path.Combine(WorkDir, "INI"))
         File.Copy(Path.Combine(mstrRoot, "src", "INI", "H0501YS_売上入力.xml"), Path.Combine(WorkDir, "INI", "H0501YS_売上入力.xml"), True)
         Dim strCommon As String = Path.Combine(WorkDir, "INI", "NnsCommon.xml")
@@ -66,7 +66,7 @@ Public Module TestEnv
             "<Xml会社>1</Xml会社><Xml店舗>1</Xml店舗><Xml端末>5</Xml端末><Xml担当者>7</Xml担当者><Xml担当Level>1</Xml担当Level>" &
             "<Xml処理店舗>99999</Xml処理店舗><XmlCSV_WRITE_PATHLast></XmlCSV_WRITE_PATHLast>" &
             "<XmlDataSource>127.0.0.1:5432/" & DBNAME & "</XmlDataSource><XmlUserId>h0501ys</XmlUserId><XmlPassword>h0501ys</XmlPassword>" &
-            "<XmlSYS_TYPE>0</XmlSYS_TYPE><XmlMultipleTax>1</XmlMultipleTax><XmlPrintMode>" & intPrintMode & "</XmlPrintMode>" & strExtra & "</XmlCommon>")
+            "<XmlSYS_TYPE>0</XmlSYS_TYPE><XmlMultipleTax>1</XmlMultipleTax><XmlPrintMode>" & intPrintMode & "</XmlPrintMode></XmlCommon>")
         Environment.SetEnvironmentVariable("NNS_COMMON_XML", strCommon)
         Environment.SetEnvironmentVariable("NNS_PRINTER_DIR", Path.Combine(WorkDir, "PRINTER"))
         gstrAPL_PATH = WorkDir

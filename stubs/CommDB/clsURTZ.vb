@@ -1,5 +1,4 @@
 ' Stand-in for the maker's clsURTZ library: the sales slip (URTZT header/total rows, URTZM lines and set component rows) read, checked, written and deleted in one transaction.
-Imports System.Reflection
 Imports Oracle.DataAccess.Client
 Imports clsCommDB.modDBMap
 

@@ -5,13 +5,11 @@ Namespace cls共通JAN
 
     Public Class mcls共通JAN
 
-        Private mcnn As OracleConnection
         Public mlngInJAN As Long                '入力コード
         Public mintKYAKU_Label_CD As Integer    '顧客ラベルのフラグ（先頭桁）
         Public mlngOutJAN As Long               '顧客コード
 
         Public Sub New(ByVal cnn As OracleConnection)
-            mcnn = cnn
         End Sub
 
         ''' <summary>

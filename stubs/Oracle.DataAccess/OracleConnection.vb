@@ -62,7 +62,7 @@ Namespace Oracle.DataAccess.Client
         ''' </summary>
         Private Shared Function fncToNpgsql(ByVal strOra As String) As String
             Dim objBld As New NpgsqlConnectionStringBuilder()
-            objBld.Port = 5432
+            objBld.Port = NpgsqlConnection.DefaultPort
             For Each strPart As String In strOra.Split(";"c)
                 Dim intEq As Integer = strPart.IndexOf("="c)
                 If intEq < 0 Then Continue For
