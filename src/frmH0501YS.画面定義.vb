@@ -243,7 +243,7 @@ Partial Public Class frmH0501YS
             .intTabStop = CInt(strData(4))
             .intFocus = CInt(strData(5))
             .strNewSet = strData(6).Trim
-            .strMemo1 = strData(7).Trim.TrimEnd
+            .strMemo1 = strData(7).Trim
             .strMemo2 = strData(8).TrimEnd
         End With
     End Sub
